@@ -68,8 +68,8 @@ Friend Class clsServiceWatcher
     ''' services database.
     ''' </summary>
     Public Declare Function OpenSCManager Lib "advapi32.dll" Alias "OpenSCManagerA" _
-            (ByVal lpMachineName As String, _
-             ByVal lpDatabaseName As String, _
+            (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpMachineName As String, _
+             <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpDatabaseName As String, _
              ByVal dwDesiredAccess As Integer) As IntPtr
 
     Public Declare Function QueryServiceConfig Lib "advapi32.dll" Alias "QueryServiceConfigW" _
@@ -136,7 +136,7 @@ Friend Class clsServiceWatcher
             retVal = EnumServicesStatus(ptrSCM, SERVICE_WIN32 Or SERVICE_DRIVER, SERVICE_ACTIVE, unmanagedBuffer, BufSize, BytesNeeded, ServicesReturned, ResumeHandle)
             For I = 0 To ServicesReturned - 1
                 EnumServiceStatus = New ENUM_SERVICE_STATUS()
-                unmanagedPointer = New IntPtr(unmanagedBuffer.ToInt32 + (I * Runtime.InteropServices.Marshal.SizeOf(GetType(ENUM_SERVICE_STATUS))))
+                unmanagedPointer = New IntPtr(unmanagedBuffer.ToInt64 + (I * Runtime.InteropServices.Marshal.SizeOf(GetType(ENUM_SERVICE_STATUS))))
                 System.Runtime.InteropServices.Marshal.PtrToStructure(unmanagedPointer, EnumServiceStatus)
                 Services.Add(EnumServiceStatus)
             Next I

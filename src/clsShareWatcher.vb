@@ -222,7 +222,7 @@ Friend Class clsShareWatcher
         For i = 0 To ReadInfo - 1
             Dim sTmp As New SHARE_INFO_502
             ' The entries lie contiguously in one buffer, so entry i starts at base + i * nsize.
-            Dim oSmtp = New IntPtr(ptrInfo.ToInt32 + (i * nsize))
+            Dim oSmtp = New IntPtr(ptrInfo.ToInt64 + (i * nsize))
             Marshal.PtrToStructure(oSmtp, sTmp)
             Dim degiso As New ShareInfo
             degiso.si502 = sTmp
@@ -238,7 +238,7 @@ Friend Class clsShareWatcher
             Select Case ConnRead
                 Case 1
                     Dim sTmp2 As New _CONNECTION_INFO_1
-                    oSmtp = New IntPtr(oldptrInfo.ToInt32)
+                    oSmtp = New IntPtr(oldptrInfo.ToInt64)
                     Marshal.PtrToStructure(oSmtp, sTmp2)
                     Dim degiso2 As New ShareInfo
                     ' All connection rows for a share refer to the same SHARE_INFO_502 object.
@@ -248,7 +248,7 @@ Friend Class clsShareWatcher
                 Case Else
                     For j = 0 To ConnRead - 1
                         Dim sTmp2 As New _CONNECTION_INFO_1
-                        oSmtp = New IntPtr(oldptrInfo.ToInt32 + (j * connsize))
+                        oSmtp = New IntPtr(oldptrInfo.ToInt64 + (j * connsize))
                         Marshal.PtrToStructure(oSmtp, sTmp2)
                         Dim degiso2 As New ShareInfo
                         degiso2.si502 = sTmp

@@ -382,7 +382,7 @@ Class clsTCPWatcher__
         rowStructSize = Marshal.SizeOf(aTCPRow)
 
         For i = 0 To count - 1
-            rowPtr = New IntPtr(tcpTableBase.ToInt32 + intSize + i * rowStructSize)
+            rowPtr = New IntPtr(tcpTableBase.ToInt64 + intSize + i * rowStructSize)
             aTCPRow = New _MIB_TCPROW()
             Marshal.PtrToStructure(rowPtr, aTCPRow)
             aryConnection.Add(aTCPRow)

@@ -1,3 +1,4 @@
+Imports informer.frmProcesses
 Imports System.ServiceProcess
 
 Partial Class frmCurrServices

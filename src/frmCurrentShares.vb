@@ -1,3 +1,4 @@
+Imports informer.frmProcesses
 Imports System.runtime.InteropServices
 
 Friend Class frmCurrentShares
