@@ -36,8 +36,18 @@ Module ModApi
         ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As IntPtr
     Public Declare Function ExtractIcon Lib "shell32.dll" Alias "ExtractIconA" (ByVal hInst As IntPtr, ByVal lpszExeFileName As String, ByVal nIconIndex As Integer) As IntPtr
     Public Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Integer
-    Public Declare Function mciSendString Lib "winmm.dll" Alias "mciSendStringA" (ByVal lpstrCommand As String, ByVal lpstrReturnString As String, _
+    Private Declare Function mciSendStringA Lib "winmm.dll" (ByVal lpstrCommand As String, ByVal lpstrReturnString As String, _
         ByVal uReturnLength As Integer, ByVal hwndCallback As Integer) As Integer
+
+    ''' <summary>
+    ''' Fills lpstrReturnString back as the Declare does. Mono's marshalling of a Declare's ByVal
+    ''' String fails on Nothing (vbNullString), so Nothing goes as an empty buffer.
+    ''' </summary>
+    Public Function mciSendString(ByVal lpstrCommand As String, ByRef lpstrReturnString As String, _
+        ByVal uReturnLength As Integer, ByVal hwndCallback As Integer) As Integer
+        If lpstrReturnString Is Nothing Then Return mciSendStringA(lpstrCommand, "", uReturnLength, hwndCallback)
+        Return mciSendStringA(lpstrCommand, lpstrReturnString, uReturnLength, hwndCallback)
+    End Function
     Public Declare Function waveOutGetVolume Lib "winmm.dll" (ByVal hwo As IntPtr, ByRef pdwVolume As Integer) As Integer
     Public Declare Function waveOutSetVolume Lib "winmm.dll" (ByVal hwo As IntPtr, ByVal dwVolume As UInteger) As Integer
     Public Declare Function GetShortPathName Lib "kernel32.dll" Alias "GetShortPathNameA" (ByVal lpszLongPath As String, ByVal lpszShortPath As String, ByVal cchBuffer As Integer) As Integer

@@ -90,7 +90,7 @@ Module Module1
     End Sub
 
     Friend Sub StartWatchers()
-        If UiContext Is Nothing Then UiContext = SynchronizationContext.Current
+        UiContext = SynchronizationContext.Current
         StartProcessWatchMachine()
         If AppSettings.EvntServiceState.Enabled Then
             ServiceWatchMachine = New clsServiceWatcher
@@ -140,7 +140,7 @@ Module Module1
     ''' waits for its first list, which the processes screen shows at once.
     ''' </summary>
     Friend Sub StartProcessWatchMachine()
-        If UiContext Is Nothing Then UiContext = SynchronizationContext.Current
+        UiContext = SynchronizationContext.Current
         ProcessWatchMachine = Nothing
         If Not (AppSettings.EvntProcessStart.Enabled Or AppSettings.EvntProcessExit.Enabled) Then Exit Sub
         Dim pwm As New ProcessMonitorClass

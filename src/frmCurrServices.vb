@@ -308,4 +308,14 @@ Partial Class frmCurrServices
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
+
+    Private Sub btnRestart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestart.Click
+        Try
+            msvc.Stop()
+            msvc.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
+            msvc.Start()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
+    End Sub
 End Class

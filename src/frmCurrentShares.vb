@@ -143,8 +143,8 @@ Friend Class frmCurrentShares
         Dim res As Integer
         If MsgBox("Do you want to stop sharing of <" & lvCurrent.SelectedItems(0).SubItems(1).Text & ">?", _
             CType((MsgBoxStyle.Question + MsgBoxStyle.YesNo), MsgBoxStyle)) = MsgBoxResult.Yes Then
-            If lvCurrent.SelectedItems(0).SubItems(3).Text = "IPC" _
-                OrElse lvCurrent.SelectedItems(0).SubItems(3).Text = "SPECIAL" Then
+            If lvCurrent.SelectedItems(0).SubItems(2).Text = "IPC" _
+                OrElse lvCurrent.SelectedItems(0).SubItems(2).Text = "SPECIAL" Then
                 If MsgBox("This is the specail system share! " & vbCrLf & _
                     "Do you really want to stop sharing of <" & lvCurrent.SelectedItems(0).SubItems(1).Text & _
                     ">?", CType((MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical), MsgBoxStyle)) _

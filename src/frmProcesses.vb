@@ -60,14 +60,14 @@ Public Class frmProcesses
                 frmProcessInfo.ProcessID = proc.Id
             End If
             If AppSettings.CheckResponding Then
-                StatusBar1.Panels(3).Text = "Checking process " & lvProc.SelectedItems(0).SubItems(0).Text & "  ..."
+                StatusBar1.Panels(1).Text = "Checking process " & lvProc.SelectedItems(0).SubItems(0).Text & "  ..."
                 Cursor = Cursors.WaitCursor
                 ' Responding can block on a hung window, hence the wait cursor.
                 If Not proc.Responding Then
-                    StatusBar1.Panels(4).Width = 172
+                    StatusBar1.Panels(2).Width = 172
                     Cursor = Cursors.Default
                 Else
-                    StatusBar1.Panels(4).Width = 0
+                    StatusBar1.Panels(2).Width = 0
                 End If
                 Cursor = Cursors.Default
             End If
@@ -86,8 +86,8 @@ Public Class frmProcesses
                         .ImageIndex = 1
                     End With
                     mnuFreeze.Text = "Go!"
-                    StatusBar1.Panels(4).Width = 172
-                    StatusBar1.Panels(4).Text = "This process is freezed!"
+                    StatusBar1.Panels(2).Width = 172
+                    StatusBar1.Panels(2).Text = "This process is freezed!"
                     Exit For
                 End If
             Next
@@ -410,9 +410,8 @@ Public Class frmProcesses
                 itm.SubItems.Add(p.ProcessorTime.ToString)
                 itm.SubItems.Add(p.ThreadsCount.ToString)
                 itm.SubItems.Add(p.HandlesCount.ToString)
-                ' For example, 5,242,880 becomes 5120 and is shown as "5,120". CInt rounds to the
-                ' nearest whole number.
-                itm.SubItems.Add(CInt(p.MemoryUsage / 1024).ToString("#,#0"))
+                ' MemoryUsage is already in KB, as in BuildList and procChanged.
+                itm.SubItems.Add(p.MemoryUsage.ToString("#,#0"))
                 Dim s As Integer
                 For Each s In Freezed
                     If s.ToString = itm.Tag.ToString Then

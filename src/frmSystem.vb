@@ -60,6 +60,7 @@ Public Class frmSystem
             Next
         Catch ex As Exception
             With lvInfo.Items.Add(ex.Message)
+                .SubItems.Add("")
             End With
         End Try
 

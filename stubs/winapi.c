@@ -580,11 +580,10 @@ static int remove_share_lines(int (*drop)(ShareLine *, const char *), const char
 static int is_share(ShareLine *l, const char *name) { return l->conn >= 0 && strcmp(l->share, name) == 0; }
 static int is_user(ShareLine *l, const char *user) { return l->conn == 1 && strcmp(l->a, user) == 0; }
 
-int NetShareDel(const WCHAR *server, const WCHAR *netname, int reserved)
+/* Mono passes a Declare's ByVal String as UTF-8 (VBByRefStr), in a Unicode Declare too. */
+int NetShareDel(const char *server, const char *netname, int reserved)
 {
-    char name[256];
-    from_utf16(netname, name, sizeof name);
-    return remove_share_lines(is_share, name) ? 0 : 2310; /* NERR_NetNameNotFound */
+    return remove_share_lines(is_share, netname ? netname : "") ? 0 : 2310; /* NERR_NetNameNotFound */
 }
 
 int NetSessionDel(const char *server, const char *client, const char *user)
@@ -707,6 +706,7 @@ int mciSendStringA(const char *command, char *ret, int retlen, int callback)
         struct stat st;
         if (!a) return 274;
         snprintf(path, sizeof path, "%.*s", (int)(a - command - 5), command + 5);
+        for (char *c = path; *c; c++) if (*c == '\\') *c = '/';  /* the program's Windows paths */
         if (stat(path, &st) != 0) return 275; /* MCIERR_FILE_NOT_FOUND */
         memset(&mci, 0, sizeof mci);
         snprintf(mci.alias, sizeof mci.alias, "%s", a + 7);

@@ -1,0 +1,80 @@
+Imports informer
+
+Public Class ScreenTests
+
+    Private Shared Function SnapshotFolder() As String
+        Return Path.Combine(Application.StartupPath, Application.ProductName & " Snapshots")
+    End Function
+
+    <Fact>
+    Public Sub SystemScreenSavesItsListAsAnHtmlSnapshot()
+        StandIn("", "")
+        Using f As New frmSystem
+            f.Show()
+            Assert.True(f.lvInfo.Items.Count > 0)
+            Dim before As Integer = If(Directory.Exists(SnapshotFolder), Directory.GetFiles(SnapshotFolder).Length, 0)
+            Dim save As StatusBarPanel = f.StatusBar1.Panels.Cast(Of StatusBarPanel)().First(Function(p) p.Text.Trim() = "Click to save")
+            Assert.Equal(1, AnswerBoxes(Sub() CallPrivate(f, "StatusBar1_PanelClick", f.StatusBar1, New StatusBarPanelClickEventArgs(save, MouseButtons.Left, 1, 0, 0)), DialogResult.OK))
+            Dim newest As String = Directory.GetFiles(SnapshotFolder).OrderBy(Function(n) File.GetLastWriteTime(n)).Last()
+            Assert.Equal(before + 1, Directory.GetFiles(SnapshotFolder).Length)
+            Assert.Contains("<TITLE>About Win32_OperatingSystem</TITLE>", File.ReadAllText(newest))
+            Assert.Contains(f.lvInfo.Items(0).Text, File.ReadAllText(newest))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProcessDetailsShowTheProcess()
+        StandIn("", "")
+        Dim own As Process = Process.GetCurrentProcess()
+        Using f As New frmProcessInfo
+            f.Show()
+            f.ProcessID = own.Id
+            Assert.Equal("About " & own.ProcessName, f.Text)
+            Assert.Equal("N/A", f.txtUser.Text)
+            Assert.Equal(own.MainModule.FileName, f.txtExePath.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' An mp3 file of 16,000 bytes (one second at 128 kbit/s) ending in an ID3v1 tag.
+    ''' </summary>
+    Private Shared Sub WriteMp3(ByVal fileName As String, ByVal title As String)
+        Dim data(15999) As Byte
+        Dim tag As String = "TAG" & title.PadRight(30) & "Artist".PadRight(30) & "Album".PadRight(30)
+        Text.Encoding.ASCII.GetBytes(tag).CopyTo(data, 16000 - 128)
+        File.WriteAllBytes(fileName, data)
+    End Sub
+
+    <Fact>
+    Public Sub MusicPlayerLoadsItsPlaylistAndPlaysThroughTheMainWindowItems()
+        Dim dir As String = StandIn("", "")
+        WriteMp3(Path.Combine(dir, "one.mp3"), "First song")
+        WriteMp3(Path.Combine(dir, "two.mp3"), "Second song")
+        Dim playlist As String = Path.Combine(Application.StartupPath, "player.playlist")
+        ' The program's paths are Windows paths (MONO_IOMAP=all maps them here).
+        File.WriteAllLines(playlist, {"one.mp3", "two.mp3", "gone.mp3"}.Select(Function(n) Path.Combine(dir, n).Replace("/", "\")).ToArray())
+        Dim main As frmInformer = informer.My.MyProject.Forms.frmInformer
+        Dim player As frmMP3 = informer.My.MyProject.Forms.frmMP3
+        Try
+            main.Show()
+            main.mnuPlayer.PerformClick()
+            Assert.Equal(2, player.lvPlayList.Items.Count)
+            Assert.Equal({"one.mp3", "First song", "Artist", "Album"},
+                         player.lvPlayList.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text).ToArray())
+            main.mnuPlay.PerformClick()
+            Assert.Equal("Music player - playing", player.Text)
+            Assert.Equal(1000, player.tbPlay.Maximum)
+            main.mnuPause.PerformClick()
+            Assert.Equal("Music player - paused", player.Text)
+            main.mnuNext.PerformClick()
+            Assert.Equal(1, player.lvPlayList.SelectedIndices(0))
+            Assert.EndsWith("two.mp3", player.ToolStripStatusLabel2.Text)
+            Assert.True(WaitFor(Function() player.lvPlayList.SelectedIndices(0) = 0, 4))
+        Finally
+            player.Close()
+            main.Close()
+            File.Delete(playlist)
+        End Try
+    End Sub
+
+End Class
