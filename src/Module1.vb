@@ -149,7 +149,16 @@ Module Module1
         AddHandler pwm.ProcessExit, AddressOf ShowNotice
         AddHandler pwm.ProcessStateChagedPID, _
             Sub(p, action) OnOpenForms(Of frmProcesses)(Sub(f) f.ProcessChangeHandler.Invoke(p, action))
-        StartThread(AddressOf pwm.DoMonkeyJob)
+        ' Under Mono a process that exits while the watcher reads it throws on the watcher's
+        ' thread; the watcher then starts again with a new first list.
+        StartThread(Sub()
+                        Do
+                            Try
+                                pwm.DoMonkeyJob()
+                            Catch ex As Exception
+                            End Try
+                        Loop While pwm._continueMonitoring
+                    End Sub)
         For i As Integer = 1 To 100
             If pwm._arrCurr.Count > 0 Then Exit For
             Thread.Sleep(50)
