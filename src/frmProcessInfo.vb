@@ -215,11 +215,16 @@ Public Class frmProcessInfo
         ' The memory has not been compressed yet\cannot be swapped out into the page file.
         Print(1, "<TABLE CELLPADDING='2' CELLSPACING='2' WIDTH=100%><TR><TD BGCOLOR='#CCCCCC'><font color=white><b> Memory: </font></b></TD></TR></TABLE>")
         Print(1, "<ul>")
-        Print(1, "<li><b>Memory used: </b>" & Format(proc.WorkingSet64, "#,#0") & "<br>")
-        Print(1, "<li><b>Max memory used: </b>" & Format(proc.MaxWorkingSet.ToInt32, "#,#0") & "<br>")
-        Print(1, "<li><b>Min memory used: </b>" & Format(proc.MinWorkingSet.ToInt32, "#,#0") & "<br>")
-        Print(1, "<li><b>Peak memory used: </b>" & Format(proc.PeakWorkingSet64, "#,#0") & "<br>")
-        Print(1, "</ul>")
+        Try
+            Print(1, "<li><b>Memory used: </b>" & Format(proc.WorkingSet64, "#,#0") & "<br>")
+            Print(1, "<li><b>Max memory used: </b>" & Format(proc.MaxWorkingSet.ToInt32, "#,#0") & "<br>")
+            Print(1, "<li><b>Min memory used: </b>" & Format(proc.MinWorkingSet.ToInt32, "#,#0") & "<br>")
+            Print(1, "<li><b>Peak memory used: </b>" & Format(proc.PeakWorkingSet64, "#,#0") & "<br>")
+        Catch ex As Exception
+            Print(1, "<font color=red>Error: " & HtmlText(ex.Message) & "</font>")
+        Finally
+            Print(1, "</ul>")
+        End Try
 
         ' Modules used
         Print(1, "<TABLE CELLPADDING='2' CELLSPACING='2' WIDTH=100%><TR><TD BGCOLOR='#CCCCCC'><font color=white><b> Modules used: </font></b></TD></TR></TABLE>")

@@ -8,6 +8,7 @@
  */
 #include <ctype.h>
 #include <dirent.h>
+#include <errno.h>
 #include <pthread.h>
 #include <signal.h>
 #include <stdint.h>
@@ -336,26 +337,80 @@ int NtQuerySystemInformation(int cls, void *buf, uint32_t len, uint32_t *retlen)
 }
 
 /* ---- advapi32: services are the lines of services.txt ---- */
-/* name|display name|type|state|binary path|account */
-typedef struct { char name[256], display[256], path[512], account[256]; int type, state; } Service;
+/* name|display name|type|state|binary path|account[|description] */
+typedef struct { char name[256], display[256], path[512], account[256], desc[512]; int type, state; } Service;
+
+/* Splits line at '|' into up to max fields (the line is changed); returns how many. */
+static int split_fields(char *line, char **fields, int max)
+{
+    int n = 0;
+    while (n < max) {
+        fields[n++] = line;
+        line = strchr(line, '|');
+        if (!line) break;
+        *line++ = 0;
+    }
+    return n;
+}
 
 static int read_services(Service **out)
 {
-    char file[1024], line[1400];
+    char file[1024], line[1400], *f7[7];
     int n = 0, cap = 16;
     Service *s = malloc(cap * sizeof(Service));
     FILE *f = fopen(data_path("services.txt", file, sizeof file), "r");
     while (f && fgets(line, sizeof line, f)) {
         line[strcspn(line, "\r\n")] = 0;
         if (!line[0] || line[0] == '#') continue;
+        int k = split_fields(line, f7, 7);
+        if (k < 4) continue;
         if (n == cap) s = realloc(s, (cap *= 2) * sizeof(Service));
         memset(&s[n], 0, sizeof(Service));
-        if (sscanf(line, "%255[^|]|%255[^|]|%d|%d|%511[^|]|%255[^\n]", s[n].name, s[n].display,
-                   &s[n].type, &s[n].state, s[n].path, s[n].account) >= 4) n++;
+        snprintf(s[n].name, sizeof s[n].name, "%s", f7[0]);
+        snprintf(s[n].display, sizeof s[n].display, "%s", f7[1]);
+        s[n].type = atoi(f7[2]);
+        s[n].state = atoi(f7[3]);
+        if (k > 4) snprintf(s[n].path, sizeof s[n].path, "%s", f7[4]);
+        if (k > 5) snprintf(s[n].account, sizeof s[n].account, "%s", f7[5]);
+        if (k > 6) snprintf(s[n].desc, sizeof s[n].desc, "%s", f7[6]);
+        n++;
     }
     if (f) fclose(f);
     *out = s;
     return n;
+}
+
+/* The service a handle from OpenServiceA names, copied into *out; 0 (errno set) if it is gone. */
+static int find_service(intptr_t h, Service *out)
+{
+    Handle *hp = get_handle(h, H_SERVICE);
+    Service *s;
+    int n = read_services(&s), found = 0;
+    for (int i = 0; hp && i < n && !found; i++)
+        if (strcasecmp(s[i].name, hp->name) == 0) { *out = s[i]; found = 1; }
+    free(s);
+    if (!found) errno = hp ? 1060 : 6; /* ERROR_SERVICE_DOES_NOT_EXIST, ERROR_INVALID_HANDLE */
+    return found;
+}
+
+/* Writes services.txt again with the state field of the named service's line changed. */
+static void write_state(const char *name, int state)
+{
+    char file[1024], tmp[1040], line[1400], copy[1400], *f7[7];
+    FILE *in = fopen(data_path("services.txt", file, sizeof file), "r");
+    snprintf(tmp, sizeof tmp, "%s.tmp", file);
+    FILE *out = in ? fopen(tmp, "w") : NULL;
+    while (out && fgets(line, sizeof line, in)) {
+        snprintf(copy, sizeof copy, "%s", line);
+        copy[strcspn(copy, "\r\n")] = 0;
+        int k = copy[0] == '#' ? 0 : split_fields(copy, f7, 7);
+        if (k < 4 || strcasecmp(f7[0], name) != 0) { fputs(line, out); continue; }
+        fprintf(out, "%s|%s|%s|%d", f7[0], f7[1], f7[2], state);
+        for (int i = 4; i < k; i++) fprintf(out, "|%s", f7[i]);
+        fputc('\n', out);
+    }
+    if (in) fclose(in);
+    if (out) { fclose(out); rename(tmp, file); }
 }
 
 intptr_t OpenSCManagerA(const char *machine, const char *db, int access) { return new_handle(H_SCM, 0, NULL); }
@@ -427,19 +482,15 @@ typedef struct {
 
 int QueryServiceConfigW(intptr_t h, void *buf, int size, int *needed)
 {
-    Handle *hp = get_handle(h, H_SERVICE);
-    Service *s, *found = NULL;
-    int n = read_services(&s);
-    for (int i = 0; hp && i < n && !found; i++)
-        if (strcasecmp(s[i].name, hp->name) == 0) found = &s[i];
+    Service sv, *found = find_service(h, &sv) ? &sv : NULL;
     size_t bytes = sizeof(QUERY_SERVICE_CONFIG);
     if (found)
         bytes += (to_utf16(found->path, NULL) + to_utf16("", NULL) * 2 + to_utf16(found->account, NULL) + to_utf16(found->display, NULL)) * sizeof(WCHAR);
     *needed = (int)bytes;
-    if (!buf || (size_t)size < bytes) { free(s); return 0; }
+    if (!buf || (size_t)size < bytes) return 0;
     QUERY_SERVICE_CONFIG *q = buf;
     memset(q, 0, sizeof *q);
-    if (!found) { free(s); return 0; }
+    if (!found) return 0;
     WCHAR *w = (WCHAR *)(q + 1);
     q->dwServiceType = found->type;
     q->dwStartType = 2;
@@ -449,7 +500,68 @@ int QueryServiceConfigW(intptr_t h, void *buf, int size, int *needed)
     q->lpDependencies = w; w += to_utf16("", w);
     q->lpServiceStartName = w; w += to_utf16(found->account, w);
     q->lpDisplayName = w; to_utf16(found->display, w);
-    free(s);
+    return 1;
+}
+
+/* Level 1 (SERVICE_CONFIG_DESCRIPTION): a pointer to the description, the seventh field. */
+int QueryServiceConfig2W(intptr_t h, int level, void *buf, int size, int *needed)
+{
+    Service sv;
+    if (!find_service(h, &sv)) return 0;
+    if (level != 1) { errno = 87; return 0; } /* ERROR_INVALID_PARAMETER */
+    size_t bytes = sizeof(WCHAR *) + (sv.desc[0] ? to_utf16(sv.desc, NULL) * sizeof(WCHAR) : 0);
+    *needed = (int)bytes;
+    if (!buf || (size_t)size < bytes) { errno = 122; return 0; } /* ERROR_INSUFFICIENT_BUFFER */
+    WCHAR **description = buf;
+    *description = NULL;
+    if (sv.desc[0]) { *description = (WCHAR *)(description + 1); to_utf16(sv.desc, *description); }
+    return 1;
+}
+
+typedef struct {
+    uint32_t dwServiceType, dwCurrentState, dwControlsAccepted, dwWin32ExitCode,
+             dwServiceSpecificExitCode, dwCheckPoint, dwWaitHint;
+} SERVICE_STATUS;
+
+/* A stopped service takes no control; a running or paused one can be stopped, and a Win32
+   service (types 16 and 32) can also be paused and continued. */
+static void fill_status(const Service *sv, SERVICE_STATUS *st)
+{
+    memset(st, 0, sizeof *st);
+    st->dwServiceType = sv->type;
+    st->dwCurrentState = sv->state;
+    if (sv->state != 1) st->dwControlsAccepted = (sv->type & 0x30) ? 3 : 1; /* STOP | PAUSE_CONTINUE */
+}
+
+int QueryServiceStatus(intptr_t h, SERVICE_STATUS *st)
+{
+    Service sv;
+    if (!find_service(h, &sv)) return 0;
+    fill_status(&sv, st);
+    return 1;
+}
+
+/* Controls 1 stop, 2 pause, 3 continue: the new state (1, 7, 4) is written to services.txt. */
+int ControlService(intptr_t h, int control, SERVICE_STATUS *st)
+{
+    static const int new_state[4] = { 0, 1, 7, 4 };
+    Service sv;
+    if (!find_service(h, &sv)) return 0;
+    fill_status(&sv, st);
+    if (control < 1 || control > 3) { errno = 1052; return 0; } /* ERROR_INVALID_SERVICE_CONTROL */
+    if (sv.state == 1) { errno = 1062; return 0; } /* ERROR_SERVICE_NOT_ACTIVE */
+    if (!(st->dwControlsAccepted & (control == 1 ? 1 : 2))) { errno = 1052; return 0; }
+    write_state(sv.name, sv.state = new_state[control]);
+    fill_status(&sv, st);
+    return 1;
+}
+
+int StartServiceA(intptr_t h, int argc, const char **argv)
+{
+    Service sv;
+    if (!find_service(h, &sv)) return 0;
+    if (sv.state != 1) { errno = 1056; return 0; } /* ERROR_SERVICE_ALREADY_RUNNING */
+    write_state(sv.name, 4);
     return 1;
 }
 

@@ -28,6 +28,24 @@ Public Class ListFormTests
     End Sub
 
     <Fact>
+    Public Sub PauseActsOnTheSelectedServiceAndADriverCannotBePaused()
+        Dim dir As String = StandIn("Spooler|Print Spooler|16|4|C:\spoolsv.exe|LocalSystem" & vbLf &
+                                    "Tcpip|TCP/IP Protocol Driver|1|4|\SystemRoot\System32\drivers\tcpip.sys|" & vbLf, "")
+        Using f As New frmCurrServices
+            f.Show()
+            f.lvCurrent.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Tcpip").Selected = True
+            Assert.False(f.btnPause.Enabled)
+            Assert.True(f.btnStop.Enabled)
+            f.lvCurrent.SelectedItems(0).Selected = False
+            f.lvCurrent.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Spooler").Selected = True
+            Assert.True(f.btnPause.Enabled)
+            Assert.Equal(0, AnswerBoxes(Sub() f.btnPause.PerformClick(), DialogResult.OK))
+            Assert.Contains("Spooler|Print Spooler|16|7|C:\spoolsv.exe|LocalSystem", File.ReadAllText(Path.Combine(dir, "services.txt")))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SharesScreenListsSharesAndConnectionsAndFollowsChanges()
         Dim dir As String = StandIn("", "share|Public|0|Shared files|C:\Users\Public" & vbLf & "conn|Public|alice|LAPTOP1|2|120" & vbLf)
         Using f As New frmCurrentShares

@@ -11,7 +11,8 @@ Public Class ScreenTests
         StandIn("", "")
         Using f As New frmSystem
             f.Show()
-            Assert.True(f.lvInfo.Items.Count > 0)
+            Assert.Equal("End of item 1", f.lvInfo.Items(f.lvInfo.Items.Count - 1).Text)
+            Assert.Equal("Total 1 items", f.StatusBar1.Panels(0).Text)
             Dim before As Integer = If(Directory.Exists(SnapshotFolder), Directory.GetFiles(SnapshotFolder).Length, 0)
             Dim save As StatusBarPanel = f.StatusBar1.Panels.Cast(Of StatusBarPanel)().First(Function(p) p.Text.Trim() = "Click to save")
             Assert.Equal(1, AnswerBoxes(Sub() CallPrivate(f, "StatusBar1_PanelClick", f.StatusBar1, New StatusBarPanelClickEventArgs(save, MouseButtons.Left, 1, 0, 0)), DialogResult.OK))
@@ -30,8 +31,23 @@ Public Class ScreenTests
             f.Show()
             f.ProcessID = own.Id
             Assert.Equal("About " & own.ProcessName, f.Text)
-            Assert.Equal("N/A", f.txtUser.Text)
+            Assert.Equal(Environment.MachineName & "\" & Environment.UserName, f.txtUser.Text)
             Assert.Equal(own.MainModule.FileName, f.txtExePath.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProcessSnapshotIsWrittenToItsEndAndTheProgramGoesOn()
+        StandIn("", "")
+        Using f As New frmProcessInfo
+            f.Show()
+            f.ProcessID = Process.GetCurrentProcess().Id
+            Dim before As Integer = If(Directory.Exists(SnapshotFolder), Directory.GetFiles(SnapshotFolder).Length, 0)
+            Assert.Equal(1, AnswerBoxes(Sub() CallPrivate(f, "btnInfo_Click", f.btnInfo, EventArgs.Empty), DialogResult.OK))
+            Dim newest As String = Directory.GetFiles(SnapshotFolder).OrderBy(Function(n) File.GetLastWriteTime(n)).Last()
+            Assert.Contains(" snapshot -", newest)
+            Assert.Contains("<b>End</font>", File.ReadAllText(newest))
+            Assert.Equal(before + 1, Directory.GetFiles(SnapshotFolder).Length)
         End Using
     End Sub
 
