@@ -65,7 +65,7 @@ Namespace System.ServiceProcess
         Private Shared Function StartServiceA(ByVal service As IntPtr, ByVal argc As Integer, ByVal argv As IntPtr) As Boolean
         End Function
 
-        ''' <summary>An open service handle, closed with CloseServiceHandle.</summary>
+        ''' <summary>An open service handle, closed with CloseServiceHandle when it is finalized.</summary>
         Private Class ServiceSafeHandle
             Inherits SafeHandle
             Public Sub New(ByVal handle As IntPtr)
@@ -221,11 +221,6 @@ Namespace System.ServiceProcess
                 Return New ServiceController() {}
             End Get
         End Property
-
-        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-            If disposing AndAlso _handle IsNot Nothing Then _handle.Dispose()
-            MyBase.Dispose(disposing)
-        End Sub
 
     End Class
 
