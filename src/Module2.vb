@@ -12,12 +12,13 @@ Module Module2
     Public Structure MEMORYSTATUSEX
         Public dwLength As Integer
         Public dwMemoryLoad As Integer
-        Public dwTotalPhys As Integer
-        Public dwAvailPhys As Integer
-        Public dwTotalPageFile As Integer
-        Public dwAvailPageFile As Integer
-        Public dwTotalVirtual As Integer
-        Public dwAvailVirtual As Integer
+        Public ullTotalPhys As Long
+        Public ullAvailPhys As Long
+        Public ullTotalPageFile As Long
+        Public ullAvailPageFile As Long
+        Public ullTotalVirtual As Long
+        Public ullAvailVirtual As Long
+        Public ullAvailExtendedVirtual As Long
     End Structure
 
 End Module

@@ -104,10 +104,9 @@ Friend Class ProcessMonitorClass
             For Each aP In _arrCurr
                 blFnd = False
                 For Each pi In _arrPrev
-                    ' Processes are matched by name, not by PID. A second instance of a
-                    ' program that is already running is not reported as started, and an exit
-                    ' is reported only when no process of that name is left.
-                    If aP.ProcessName = pi.ProcessName Then
+                    ' Processes are matched by PID and name, so each instance of a program is
+                    ' reported on its own, and a PID taken over by another program is a start.
+                    If aP.PID = pi.PID AndAlso aP.ProcessName = pi.ProcessName Then
                         blFnd = True
                         ' A difference in any of these five values raises procChanged.
                         ' ProcessorTime grows with CPU use, so busy processes are reported on
@@ -154,7 +153,7 @@ Friend Class ProcessMonitorClass
             For Each pi In _arrPrev
                 blFnd = False
                 For Each aP In _arrCurr
-                    If aP.ProcessName = pi.ProcessName Then
+                    If aP.PID = pi.PID AndAlso aP.ProcessName = pi.ProcessName Then
                         blFnd = True
                         Exit For
                     End If
@@ -302,14 +301,17 @@ Friend Class ProcessMonitorClass
 
         dataSize = &H400  '<- 1024
         pSHandleInfoBuf = Marshal.AllocHGlobal(dataSize)
-        ' This first call only learns the needed size into pSize. The buffer is then
-        ' reallocated to that size and the query is repeated.
+        ' While the table does not fit (STATUS_INFO_LENGTH_MISMATCH), the buffer is reallocated
+        ' to the size learnt into pSize, or twice as large when none was told or handles were
+        ' opened in between, and the query is repeated.
         ret = ModNtfunctions.NtQuerySystemInformation(16, pSHandleInfoBuf, dataSize, pSize)
-        Marshal.FreeHGlobal(pSHandleInfoBuf) : dataSize = pSize
-        pSHandleInfoBuf = Marshal.AllocHGlobal(dataSize)
-        ret = ModNtfunctions.NtQuerySystemInformation(16, pSHandleInfoBuf, dataSize, pSize)
+        Do While ret = &HC0000004
+            Marshal.FreeHGlobal(pSHandleInfoBuf) : dataSize = Math.Max(pSize, dataSize * 2)
+            pSHandleInfoBuf = Marshal.AllocHGlobal(dataSize)
+            ret = ModNtfunctions.NtQuerySystemInformation(16, pSHandleInfoBuf, dataSize, pSize)
+        Loop
         ' The buffer starts with a 32-bit entry count, followed by fixed-size entries.
-        entrySize = Marshal.ReadInt32(pSHandleInfoBuf)  'get the number of the handles to list
+        If ret = 0 Then entrySize = Marshal.ReadInt32(pSHandleInfoBuf) 'get the number of the handles to list
         offsetLen = Marshal.SizeOf(GetType(Int32))       'offset len
         ' Entry N starts at 4 + N * dataSize; with 16-byte entries, entry 2 starts at byte 36.
         dataSize = Marshal.SizeOf(SysHandleInfo)         'data size to read
@@ -317,7 +319,7 @@ Friend Class ProcessMonitorClass
         'loop thru the number of handles
         For loopVar = 0 To (entrySize - 1)
             'calculates the pointer to the new structure of infos to copy
-            offset = New IntPtr(pSHandleInfoBuf.ToInt32 + offsetLen + (loopVar * dataSize))
+            offset = New IntPtr(pSHandleInfoBuf.ToInt64 + offsetLen + (loopVar * dataSize))
             'copy values inside new structure
             Marshal.PtrToStructure(offset, SysHandleInfo)
             'if the is an handle for this procID, add it

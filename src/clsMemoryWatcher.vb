@@ -43,8 +43,8 @@ Public Class clsMemoryWatcher
                     'запускаем отправку уведомления по электронной почте
                     If .MailEnabled Then
                         Dim eMailMsg As New System.Net.Mail.MailMessage( _
-                            AppSettings.EvntProcessExit.MailFrom, AppSettings.EvntProcessExit.MailTo, _
-                            AppSettings.EvntProcessExit.MailSubject, _
+                            .MailFrom, .MailTo, _
+                            .MailSubject, _
                             "LOW MEMORY! Memory available - " & newMemory.ToString("#,#0") & " Mb." _
                         )
 

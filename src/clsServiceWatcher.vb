@@ -213,8 +213,8 @@ Friend Class clsServiceWatcher
                             'запускаем отправку уведомления по электронной почте
                             If .MailEnabled Then
                                 Dim eMailMsg As New System.Net.Mail.MailMessage( _
-                                    AppSettings.EvntProcessExit.MailFrom, AppSettings.EvntProcessExit.MailTo, _
-                                    AppSettings.EvntProcessExit.MailSubject, strEvent _
+                                    .MailFrom, .MailTo, _
+                                    .MailSubject, strEvent _
                                 )
 
                                 eMailSender.Msg = eMailMsg
@@ -257,8 +257,8 @@ Friend Class clsServiceWatcher
                             'запускаем отправку уведомления по электронной почте
                             If .MailEnabled Then
                                 Dim eMailMsg As New System.Net.Mail.MailMessage( _
-                                    AppSettings.EvntProcessExit.MailFrom, AppSettings.EvntProcessExit.MailTo, _
-                                    AppSettings.EvntProcessExit.MailSubject, strEvent _
+                                    .MailFrom, .MailTo, _
+                                    .MailSubject, strEvent _
                                 )
 
                                 eMailSender.Msg = eMailMsg
@@ -282,8 +282,8 @@ Friend Class clsServiceWatcher
     End Sub
 
     ''' <summary>
-    ''' Two-call pattern. The 1024-byte call learns BytesNeeded, and the second call fills a buffer
-    ''' of exactly that size.
+    ''' Two-call pattern. When the 1024-byte call fails, it has learnt BytesNeeded, and the second
+    ''' call fills a buffer of exactly that size.
     ''' </summary>
     Public Function GetServiceConfig(ByRef servicename As String) As QUERY_SERVICE_CONFIG
         Dim retVal, BytesNeeded, BufSize As Integer
@@ -304,10 +304,12 @@ Friend Class clsServiceWatcher
 
         retVal = QueryServiceConfig(hSC, unmanagedBuffer, 1024, BytesNeeded)
 
-        System.Runtime.InteropServices.Marshal.FreeHGlobal(unmanagedBuffer)
+        If retVal = 0 Then
+            System.Runtime.InteropServices.Marshal.FreeHGlobal(unmanagedBuffer)
 
-        unmanagedBuffer = System.Runtime.InteropServices.Marshal.AllocHGlobal(BytesNeeded)
-        retVal = QueryServiceConfig(hSC, unmanagedBuffer, BytesNeeded, BytesNeeded)
+            unmanagedBuffer = System.Runtime.InteropServices.Marshal.AllocHGlobal(BytesNeeded)
+            retVal = QueryServiceConfig(hSC, unmanagedBuffer, BytesNeeded, BytesNeeded)
+        End If
         ' The LPWStr fields are copied into managed strings here, which must happen before the
         ' buffer they point into is freed.
         System.Runtime.InteropServices.Marshal.PtrToStructure(unmanagedBuffer, ServiceConfig)

@@ -121,9 +121,10 @@ Friend Class clsShareWatcher
                 For Each bSI In NewSessions
                     foundCimI = False
                     ' The row key is the share name joined to the client name of the connection,
-                    ' for example "Docs" + "PC1". A share-only row has an empty client name, so
-                    ' its key is just the share name. The first matching row wins.
-                    If aSI.si502.netname + aSI.ci1.coni1_netname = bSI.si502.netname + bSI.ci1.coni1_netname Then
+                    ' for example "Docs" + "\" + "PC1"; neither name can hold a backslash. A
+                    ' share-only row has an empty client name, so its key is the share name and
+                    ' "\". The first matching row wins.
+                    If aSI.si502.netname + "\" + aSI.ci1.coni1_netname = bSI.si502.netname + "\" + bSI.ci1.coni1_netname Then
                         ' Only the open count is compared, so a change in user or time alone
                         ' raises no change event.
                         If aSI.ci1.coni1_num_opens = bSI.ci1.coni1_num_opens Then
@@ -154,7 +155,7 @@ Friend Class clsShareWatcher
                         RaiseEvent ShareClose(strEvent)
                         If AppSettings.EvntShareClose.SoundEnabled AndAlso AppSettings.EvntShareClose.Sound <> "" Then PlaySound(AppSettings.EvntShareClose.Sound, 0, 131073)
                         If AppSettings.EvntShareClose.MailEnabled Then
-                            Dim Msg As New System.Net.Mail.MailMessage(AppSettings.EvntProcessExit.MailFrom, AppSettings.EvntProcessExit.MailTo, AppSettings.EvntProcessExit.MailSubject, strEvent)
+                            Dim Msg As New System.Net.Mail.MailMessage(AppSettings.EvntShareClose.MailFrom, AppSettings.EvntShareClose.MailTo, AppSettings.EvntShareClose.MailSubject, strEvent)
                             eMailSender.Msg = Msg
                             eMailSender.eMailServer = AppSettings.EvntShareClose.MailServer
                             eMailSender.SendAMessage()
@@ -167,7 +168,7 @@ Friend Class clsShareWatcher
             For Each bSI In NewSessions
                 For Each aSI In CurrSessions
                     foundCimI = False
-                    If aSI.si502.netname + aSI.ci1.coni1_netname = bSI.si502.netname + bSI.ci1.coni1_netname Then
+                    If aSI.si502.netname + "\" + aSI.ci1.coni1_netname = bSI.si502.netname + "\" + bSI.ci1.coni1_netname Then
                         foundCimI = True
                         Exit For
                     End If
@@ -185,7 +186,7 @@ Friend Class clsShareWatcher
                         RaiseEvent ShareOpen(strEvent)
                         If AppSettings.EvntShareOpen.SoundEnabled AndAlso AppSettings.EvntShareOpen.Sound <> "" Then PlaySound(AppSettings.EvntShareOpen.Sound, 0, 131073)
                         If AppSettings.EvntShareOpen.MailEnabled Then
-                            Dim Msg As New System.Net.Mail.MailMessage(AppSettings.EvntProcessExit.MailFrom, AppSettings.EvntProcessExit.MailTo, AppSettings.EvntProcessExit.MailSubject, strEvent)
+                            Dim Msg As New System.Net.Mail.MailMessage(AppSettings.EvntShareOpen.MailFrom, AppSettings.EvntShareOpen.MailTo, AppSettings.EvntShareOpen.MailSubject, strEvent)
                             eMailSender.Msg = Msg
                             eMailSender.eMailServer = AppSettings.EvntShareOpen.MailServer
                             eMailSender.SendAMessage()
@@ -233,6 +234,8 @@ Friend Class clsShareWatcher
             oldptrInfo = IntPtr.Zero : ConnResume = IntPtr.Zero
             ' Passing the share name as qualifier limits the result to connections to that share.
             ReturnVal = NetConnectionEnum(Nothing, sTmp.netname, 1, oldptrInfo, MAX_PREFERRED_LENGTH, ConnRead, ConnTotal, ConnResume)
+            ' A failed lookup lists no connection (ConnRead may still hold the share before's).
+            If ReturnVal <> 0 Then ConnRead = 0
             Dim connsize As Integer = Marshal.SizeOf(GetType(_CONNECTION_INFO_1))
             ' Both branches produce the same rows. With ConnRead = 0 the loop body never runs.
             Select Case ConnRead

@@ -169,9 +169,10 @@ Public Class clsSystemUsage
             ' Guards against division by a zero or negative interval. In that case the previous
             ' _CPU and _HDDop values are kept.
             If STI.liKeSystemTime - time1 > 0 Then
-                ' Busy percent is 100 minus idle time over elapsed time. For example, 4,000,000
-                ' idle units over 5,000,000 elapsed units gives 100 - 80 = 20.
-                _CPU = 100 - CDbl(SPI.IdleTime - idletime1) / (STI.liKeSystemTime - time1) * 100
+                ' Busy percent is 100 minus idle time over elapsed time. The idle time is summed
+                ' over all processors, so the elapsed time counts once for each. For example,
+                ' 8,000,000 idle units over 5,000,000 elapsed units on 2 processors gives 100 - 80 = 20.
+                _CPU = 100 - CDbl(SPI.IdleTime - idletime1) / ((STI.liKeSystemTime - time1) * Environment.ProcessorCount) * 100
                 ' Bytes read plus written, scaled from 100 ns units to seconds. For example,
                 ' 1,000,000 bytes over 5,000,000 units gives 2,000,000 bytes per second.
                 _HDDop = CDbl(SPI.ReadTransferCount + SPI.WriteTransferCount - HDDBytes1) / (STI.liKeSystemTime - time1) * 10000000

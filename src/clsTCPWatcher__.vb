@@ -260,9 +260,9 @@ Class clsTCPWatcher__
                                 End If
                             End If
                             If AppSettings.EvntNetworkOpen.MailEnabled Then
-                                am = New MailMessage(AppSettings.EvntProcessExit.MailFrom, _
-                                    AppSettings.EvntProcessExit.MailTo, _
-                                    AppSettings.EvntProcessExit.MailSubject, _
+                                am = New MailMessage(AppSettings.EvntNetworkOpen.MailFrom, _
+                                    AppSettings.EvntNetworkOpen.MailTo, _
+                                    AppSettings.EvntNetworkOpen.MailSubject, _
                                     netMsg)
                                 eMailSender.Msg = am
 
@@ -317,9 +317,9 @@ Class clsTCPWatcher__
                                 End If
                             End If
                             If AppSettings.EvntNetworkClose.MailEnabled Then
-                                Dim mm As New MailMessage(AppSettings.EvntProcessExit.MailFrom, _
-                                    AppSettings.EvntProcessExit.MailTo, _
-                                    AppSettings.EvntProcessExit.MailSubject, _
+                                Dim mm As New MailMessage(AppSettings.EvntNetworkClose.MailFrom, _
+                                    AppSettings.EvntNetworkClose.MailTo, _
+                                    AppSettings.EvntNetworkClose.MailSubject, _
                                     netMsg)
                                 eMailSender.Msg = mm
 
@@ -370,14 +370,18 @@ Class clsTCPWatcher__
         ret = 0
 
         ' With a zero size, this first call only reports the needed buffer size in dwSize. The
-        ' second call fills the buffer.
+        ' next call fills the buffer, or, when a connection opened in between and the table no
+        ' longer fits (ERROR_INSUFFICIENT_BUFFER), reports the new size and is made again.
         ret = GetTcpTable(tcpTableBase, dwSize, False)
-        tcpTableBase = Marshal.AllocHGlobal(dwSize)
-        ret = GetTcpTable(tcpTableBase, dwSize, False)
+        Do While ret = 122
+            Marshal.FreeHGlobal(tcpTableBase)
+            tcpTableBase = Marshal.AllocHGlobal(dwSize)
+            ret = GetTcpTable(tcpTableBase, dwSize, False)
+        Loop
 
         ' The buffer starts with an Int32 row count followed by the rows. With a 20-byte row,
-        ' row 2 starts at base + 4 + 2 * 20 = base + 44.
-        count = Marshal.ReadInt32(tcpTableBase)
+        ' row 2 starts at base + 4 + 2 * 20 = base + 44. A failed call lists no rows.
+        If ret = 0 Then count = Marshal.ReadInt32(tcpTableBase)
         intSize = Marshal.SizeOf(GetType(System.Int32))
         rowStructSize = Marshal.SizeOf(aTCPRow)
 

@@ -249,6 +249,12 @@ Partial Class frmCurrServices
         btnPause.Enabled = False
         btnStop.Enabled = False
         btnContinue.Enabled = False
+        ' The service is gone since the list was made, so no button may act on it.
+        If IsNothing(msvc) OrElse msvc.ServiceName.ToUpper <> key.lpServiceName.ToUpper Then
+            msvc = Nothing
+            btnRestart.Enabled = False
+            Exit Sub
+        End If
         btnRestart.Enabled = msvc.CanPauseAndContinue
         If msvc.CanPauseAndContinue Then
             btnPause.Enabled = True

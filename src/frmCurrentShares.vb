@@ -103,6 +103,7 @@ Friend Class frmCurrentShares
                     lvi.ForeColor = Color.SteelBlue
                 End If
                 lvCurrent.Items.Add(lvi)
+                tslTotal.Text = (lvCurrent.Items.Count) & " items"
             Else
                 Dim lvfi As LVFINDINFO
                 lvfi.flags = LVFI_STRING
@@ -158,7 +159,7 @@ Friend Class frmCurrentShares
         ' res stays 0 when the user answers No, so only a nonzero result from the call shows a
         ' message.
         If res Then
-            MsgBox(res & vbTab & ErrorToString(res), CType((MsgBoxStyle.Critical), MsgBoxStyle))
+            MsgBox(res & vbTab & New System.ComponentModel.Win32Exception(res).Message, CType((MsgBoxStyle.Critical), MsgBoxStyle))
         End If
     End Sub
 
@@ -178,10 +179,10 @@ Friend Class frmCurrentShares
             & "> , user <" & lvCurrent.SelectedItems(0).SubItems(3).Text & ">?", _
             CType((MsgBoxStyle.Question + MsgBoxStyle.YesNo), MsgBoxStyle)) _
             = MsgBoxResult.Yes Then
-            res = NetSessionDel("", "", lvCurrent.SelectedItems(0).SubItems(3).Text)
+            res = NetSessionDel("", "\\" & lvCurrent.SelectedItems(0).SubItems(4).Text, lvCurrent.SelectedItems(0).SubItems(3).Text)
         End If
         If res Then
-            MsgBox(res & vbTab & ErrorToString(res), CType((MsgBoxStyle.Critical), MsgBoxStyle))
+            MsgBox(res & vbTab & New System.ComponentModel.Win32Exception(res).Message, CType((MsgBoxStyle.Critical), MsgBoxStyle))
         End If
     End Sub
 End Class

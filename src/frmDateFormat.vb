@@ -22,11 +22,11 @@ Public Class frmDateFormat
         If rbDateNone.Checked Then strFormat = ""
 
         ' With date None this yields "ddd, ", and Trim below drops its trailing space, e.g. "ddd,"
-        ' & " " & "HH:mm".
+        ' & " " & "HH:mm". The outer Trim drops the space before a time that follows no date.
         If chkDOW.Checked Then strFormat = "ddd, " & strFormat
 
-        If rbLongTime.Checked Then strFormat = Trim(strFormat) & " " & CultureInfo.CurrentCulture.DateTimeFormat.LongTimePattern
-        If rbShortTime.Checked Then strFormat = Trim(strFormat) & " " & CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern
+        If rbLongTime.Checked Then strFormat = Trim(Trim(strFormat) & " " & CultureInfo.CurrentCulture.DateTimeFormat.LongTimePattern)
+        If rbShortTime.Checked Then strFormat = Trim(Trim(strFormat) & " " & CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern)
 
         If strFormat.Trim = "" Then
             lblExample.Text = ""

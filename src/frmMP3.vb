@@ -15,7 +15,7 @@ Public Class frmMP3
  ''' <summary>
  ''' Reads the ID3v1 block in the file's last 128 bytes: "TAG", then 30-byte title, artist and album
  ''' fields at offsets 3, 33 and 63. Without "TAG" the fields stay Nothing. A file under 128 bytes
- ''' makes the seek throw, and the callers then skip that file.
+ ''' makes the seek throw (the file is closed all the same), and the callers then skip that file.
  ''' </summary>
  Public Function GetMP3Tags(ByVal filename As String) As MP3
   Dim mp3data(128) As Byte
@@ -24,9 +24,12 @@ Public Class frmMP3
   Dim mp3info As String
   Dim returnTags As New MP3
   Dim tagcheck As String
-  fs.Seek(-128, IO.SeekOrigin.End)
-  fs.Read(mp3data, 0, 128)
-  fs.Close()
+  Try
+   fs.Seek(-128, IO.SeekOrigin.End)
+   fs.Read(mp3data, 0, 128)
+  Finally
+   fs.Close()
+  End Try
   mp3info = ascii.GetString(mp3data)
   tagcheck = mp3info.Substring(0, 3)
   If tagcheck = "TAG" Then
@@ -135,6 +138,11 @@ Public Class frmMP3
      ' selecting again.
      MakeItemsList()
      SavePlayList(Application.StartupPath & "\player.playlist")
+     ' The last entry went: there is nothing left to select or play.
+     If lvPlayList.Items.Count = 0 Then
+      ToolStripStatusLabel1.Text = "Items - 0"
+      Exit Sub
+     End If
      If aItem >= lvPlayList.Items.Count Then
       lvPlayList.Items(0).Selected = True
      Else
@@ -190,6 +198,11 @@ Public Class frmMP3
 
   ' The alias must be closed first, otherwise opening a new file under the same alias fails.
   mciSendString("close myalias", vbNullString, 0, Handle.ToInt32)
+  ' No entry is left to play.
+  If aFile Is Nothing Then
+   Timer1.Enabled = False
+   Exit Sub
+  End If
   Dim afilepath As String = aFile.Tag.ToString
   shortpath = String.Empty.PadLeft(255, Chr(0))
   If Dir(afilepath) <> "" Then
@@ -203,6 +216,8 @@ Public Class frmMP3
    ' position can be compared directly.
    mciSendString("status myalias length", SResult, 255, Handle.ToInt32)
    SResult = Trim(Replace(SResult, Chr(0), ""))
+   ' A file the device could not open has no length.
+   If SResult = "" Then SResult = "0"
    tbPlay.Maximum = SResult
    mciSendString("play myalias notify", Chr(0), 0, Handle.ToInt32)
    Timer1.Enabled = True
@@ -212,11 +227,13 @@ Public Class frmMP3
    End With
   Else
 
-   ' The file is missing: drop the selected entry, save the list, select the entry now at that
-   ' index (or the first), and play it.
+   ' The file is missing: drop the selected entry, rebuild the random pool, save the list, select
+   ' the entry now at that index (or the first), and play it. With no entry left, nothing plays.
    Dim aItem As Integer = lvPlayList.SelectedItems(0).Index
    lvPlayList.SelectedItems(0).Remove()
+   MakeItemsList()
    SavePlayList(Application.StartupPath & "\player.playlist")
+   If lvPlayList.Items.Count = 0 Then Exit Sub
    If aItem >= lvPlayList.Items.Count Then
     lvPlayList.Items(0).Selected = True
    Else
@@ -414,7 +431,7 @@ Public Class frmMP3
   End If
 
   For Each aFile As String In files
-   Dim aExt As String = aFile.Substring(aFile.LastIndexOf(".") + 1)
+   Dim aExt As String = aFile.Substring(aFile.LastIndexOf(".") + 1).ToLower
    Select Case aExt
     Case "mp3", "wma", "playlist"
      AudioFilesCount += 1
@@ -440,7 +457,7 @@ Public Class frmMP3
      objLVitem.SubItems.Add(id3tags.id3Artist)
      objLVitem.SubItems.Add(id3tags.id3Album)
      objLVitem.ToolTipText = aFile & vbNewLine & "Title: " & id3tags.id3Title & vbNewLine & "Artist: " & id3tags.id3Artist & vbNewLine & "Album: " & id3tags.id3Album
-     objLVitem.ImageIndex = 0
+     objLVitem.ImageIndex = IIf(aFile.Substring(aFile.LastIndexOf(".") + 1).ToLower = "wma", 1, 0)
     Case "playlist"
      Dim aList As New ArrayList
      FileOpen(1, aFile, OpenMode.Input)
@@ -485,9 +502,9 @@ Public Class frmMP3
    tbVolume.Value = 0
   Else
    Dim sVolume As String
-   ' Keeps the first half of the hex digits. Example: &H80008000 gives "80008000", then "8000",
-   ' which is 32768 on the 0–65535 slider.
-   sVolume = Hex(CVolume).Substring(0, Hex(CVolume).Length \ 2)
+   ' Keeps the high word's four hex digits. Example: &H80008000 gives "80008000", then "8000",
+   ' which is 32768 on the 0–65535 slider, and &H0FFF0FFF gives "0FFF".
+   sVolume = Hex(CVolume).PadLeft(8, "0"c).Substring(0, 4)
    tbVolume.Value = CInt("&H" & sVolume)
   End If
 
@@ -518,7 +535,8 @@ Public Class frmMP3
  ''' <summary>
  ''' Callers must have an item selected. Random mode ignores booForward and draws from ItmList.
  ''' Otherwise forward wraps from the last item to 0 and back wraps from 0 to the last item. Entries
- ''' whose file is gone are removed and the draw repeats.
+ ''' whose file is gone are removed, the random pool is rebuilt and the draw repeats; when none is
+ ''' left, the result is Nothing.
  ''' </summary>
  Public Function GetItem2Play(ByVal booForward As Boolean) As ListViewItem
   Dim aIndex As Integer
@@ -551,6 +569,8 @@ Public Class frmMP3
     Exit Do
    Else
     newItem.Remove()
+    MakeItemsList()
+    If lvPlayList.Items.Count = 0 Then Return Nothing
    End If
   Loop
   newItem.Selected = True

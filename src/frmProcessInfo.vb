@@ -27,7 +27,9 @@ Public Class frmProcessInfo
             _processID = value
 
             ' Any exception, such as access denied on MainModule or the process having exited,
-            ' ends the setter silently and leaves fields filled so far.
+            ' ends the setter silently and leaves fields filled so far; the others keep the
+            ' placeholders put first, not the values of the process before.
+            Me.ProcessID = -999
             Try
                 ' Ïîïûáàòüñÿ íàéòè ïðîöåññ
                 Dim _processes() As System.Diagnostics.Process = Process.GetProcesses
@@ -39,6 +41,8 @@ Public Class frmProcessInfo
                         Exit For
                     End If
                 Next
+                ' No process has this id any more.
+                If i = _processes.Length Then proc = Nothing
 
                 ' þçåð è õàíäëû
                 Dim icoHandle As IntPtr = Nothing
@@ -96,6 +100,8 @@ Public Class frmProcessInfo
 
     Private Sub btnInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInfo.Click
         Dim handle As IntPtr
+        ' The process has exited: there is nothing to describe.
+        If proc Is Nothing Then Exit Sub
 
         Dim snapFolderName As String = ""
         Select Case AppSettings.FilesPath
@@ -171,11 +177,12 @@ Public Class frmProcessInfo
         ' Running info
         Print(1, "<TABLE CELLPADDING='2' CELLSPACING='2' WIDTH=100%><TR><TD BGCOLOR='#CCCCCC'><font color=white size=+1><b> Running:</font></b></TD></TR></TABLE>")
         Print(1, "<blockquote>")
-        Print(1, "<b>Priority: </b>" & proc.BasePriority.ToString & "<br>")
 
         ' These properties throw if the process has exited or cannot be queried; the error is
         ' written into the report and the report continues.
         Try
+            Print(1, "<b>Priority: </b>" & proc.BasePriority.ToString & "<br>")
+            handle = proc.Handle
             Print(1, "<b>Process handle: </b>" & IIf(handle.ToInt32 = 0, "N\A", handle).ToString & "<br>")
             Print(1, "<b>Main window hande: </b>" & proc.MainWindowHandle.ToString & "<br>")
             Print(1, "<b>Main window title: </b>" & HtmlText(proc.MainWindowTitle) & "<br>")
@@ -193,10 +200,15 @@ Public Class frmProcessInfo
         ' Times
         Print(1, "<TABLE CELLPADDING='2' CELLSPACING='2' WIDTH=100%><TR><TD BGCOLOR='#CCCCCC'><font color=white><b> Times: </font></b></TD></TR></TABLE>")
         Print(1, "<ul>")
-        Print(1, "<li><b>Total processor time: </b>" & proc.TotalProcessorTime.ToString & "<br>")
-        Print(1, "<li><b>User processor time: </b>" & proc.UserProcessorTime.ToString & "<br>")
-        Print(1, "<li><b>Privileged processor time: </b>" & proc.PrivilegedProcessorTime.ToString & "<br>")
-        Print(1, "</ul>")
+        Try
+            Print(1, "<li><b>Total processor time: </b>" & proc.TotalProcessorTime.ToString & "<br>")
+            Print(1, "<li><b>User processor time: </b>" & proc.UserProcessorTime.ToString & "<br>")
+            Print(1, "<li><b>Privileged processor time: </b>" & proc.PrivilegedProcessorTime.ToString & "<br>")
+        Catch ex As Exception
+            Print(1, "<font color=red>Error: " & HtmlText(ex.Message) & "</font>")
+        Finally
+            Print(1, "</ul>")
+        End Try
 
         ' IO ops
         Print(1, "<TABLE CELLPADDING='2' CELLSPACING='2' WIDTH=100%><TR><TD BGCOLOR='#CCCCCC'><font color=white><b> IO operations: </font></b></TD></TR></TABLE>")
@@ -209,9 +221,14 @@ Public Class frmProcessInfo
         Print(1, "<ul>")
         ' "#,#0" adds group separators, e.g. 1234567 prints as "1,234,567" with the current
         ' culture's separator.
-        Print(1, "<li><b>Paged memory usage: </b>" & Format(proc.PagedMemorySize64, "#,#0") & "<br>")
-        Print(1, "<li><b>Peak paged memory usage: </b>" & Format(proc.PeakPagedMemorySize64, "#,#0") & "<br>")
-        Print(1, "</ul>")
+        Try
+            Print(1, "<li><b>Paged memory usage: </b>" & Format(proc.PagedMemorySize64, "#,#0") & "<br>")
+            Print(1, "<li><b>Peak paged memory usage: </b>" & Format(proc.PeakPagedMemorySize64, "#,#0") & "<br>")
+        Catch ex As Exception
+            Print(1, "<font color=red>Error: " & HtmlText(ex.Message) & "</font>")
+        Finally
+            Print(1, "</ul>")
+        End Try
         ' The memory has not been compressed yet\cannot be swapped out into the page file.
         Print(1, "<TABLE CELLPADDING='2' CELLSPACING='2' WIDTH=100%><TR><TD BGCOLOR='#CCCCCC'><font color=white><b> Memory: </font></b></TD></TR></TABLE>")
         Print(1, "<ul>")

@@ -53,12 +53,15 @@ Public Class frmProcesses
         End If
         If lvProc.SelectedItems.Count = 0 Then Exit Sub
         Try
-            ' Column 0 holds the PID. If the process has exited, this throws and the rest of the
-            ' handler is skipped.
+            ' Column 0 holds the PID. If the process has exited, this throws, the rest of the
+            ' handler is skipped and no process is left to act on.
+            proc = Nothing
             proc = Process.GetProcessById(CInt(lvProc.SelectedItems(0).Text))
             If frmProcessInfo.IsHandleCreated Then
                 frmProcessInfo.ProcessID = proc.Id
             End If
+            ' The notice panel shows only for a process found not responding or frozen below.
+            StatusBar1.Panels(2).Width = 0
             If AppSettings.CheckResponding Then
                 StatusBar1.Panels(1).Text = "Checking process " & lvProc.SelectedItems(0).SubItems(0).Text & "  ..."
                 Cursor = Cursors.WaitCursor
@@ -132,11 +135,11 @@ Public Class frmProcesses
                     Dim SourceIcon As Icon
                     ' MainModule throws for processes this one cannot open. The row stays in the
                     ' list, but without an icon or the grey freeze colour.
-                    With Process.GetProcessById(.PID)
+                    Using aProcess As Process = Process.GetProcessById(.PID)
                         ' "\??\" is the native object-manager prefix that some module paths carry,
                         ' and ExtractIcon expects a plain file path. Index 0 asks for the first
                         ' icon, and a zero handle means none was found.
-                        SourceIcRef = ExtractIcon(Handle, .MainModule.FileName.Replace("\??\", ""), 0)
+                        SourceIcRef = ExtractIcon(Handle, aProcess.MainModule.FileName.Replace("\??\", ""), 0)
                         If SourceIcRef.ToInt32 Then
                             ' Icon.FromHandle does not take ownership, so the handle is still
                             ' freed with DestroyIcon. The image list keeps its own copy.
@@ -146,7 +149,7 @@ Public Class frmProcesses
                             SourceIcon.Dispose()
                             DestroyIcon(SourceIcRef)
                         End If
-                    End With
+                    End Using
 
                     For Each _freezedPID As Integer In Freezed
                         If _freezedPID.ToString = itm.Tag.ToString Then
@@ -422,8 +425,8 @@ Public Class frmProcesses
                 Try
                     Dim SourceIcRef As IntPtr
                     Dim SourceIcon As Icon
-                    With Process.GetProcessById(p.PID)
-                        SourceIcRef = ExtractIcon(Handle, .MainModule.FileName.Replace("\??\", ""), 0)
+                    Using aProcess As Process = Process.GetProcessById(p.PID)
+                        SourceIcRef = ExtractIcon(Handle, aProcess.MainModule.FileName.Replace("\??\", ""), 0)
                         If SourceIcRef.ToInt32 Then
                             SourceIcon = Icon.FromHandle(SourceIcRef)
                             ImageList2.Images.Add(SourceIcon)
@@ -431,7 +434,7 @@ Public Class frmProcesses
                             SourceIcon.Dispose()
                             DestroyIcon(SourceIcRef)
                         End If
-                    End With
+                    End Using
                 Catch ex As Exception
                     'do nothing
                 End Try

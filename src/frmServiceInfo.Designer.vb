@@ -36,6 +36,7 @@ Partial Class frmServiceInfo
         '
         'BackgroundWorker1
         '
+        Me.BackgroundWorker1.WorkerSupportsCancellation = True
         '
         'frmServiceInfo
         '

@@ -54,11 +54,16 @@ Public Class frmServiceInfo
         End Set
     End Property
 
+    ''' <summary>
+    ''' A run still busy with an earlier service is cancelled, and it starts this one when it
+    ''' completes.
+    ''' </summary>
     Friend Sub DisplayServiceInfo()
         If Me.BackgroundWorker1.IsBusy Then
             BackgroundWorker1.CancelAsync()
+        Else
+            BackgroundWorker1.RunWorkerAsync()
         End If
-        BackgroundWorker1.RunWorkerAsync()
     End Sub
 
     ''' <summary>
@@ -90,6 +95,8 @@ Public Class frmServiceInfo
                     Exit For
                 End If
             Next msvc
+            ' The service is not listed any more, so no controller describes it.
+            If msvc.ServiceName.ToUpper() <> _aESS.lpServiceName.ToUpper() Then msvc = Nothing
             Dim sd As New SERVICE_DESCRIPTION
             Dim lpBuffer As IntPtr = IntPtr.Zero
             Dim uBuffSize As Int32 = 0
@@ -162,7 +169,18 @@ Public Class frmServiceInfo
             End Try
         End If
         adata += "</body></html>"
-        WebBrowser1.DocumentText = adata
+        ' The page is shown on the form's thread, when the work completes, unless a later call has
+        ' cancelled it.
+        e.Cancel = BackgroundWorker1.CancellationPending
+        e.Result = adata
+    End Sub
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Cancelled Then
+            BackgroundWorker1.RunWorkerAsync()
+        Else
+            WebBrowser1.DocumentText = CStr(e.Result)
+        End If
     End Sub
 
 #Region "Init and end"

@@ -130,12 +130,12 @@ Public Class frmSystem
 
             Print(1, "<HTML>" & vbCrLf & _
                  "<HEAD>" & vbCrLf & _
-                 "<TITLE>About " & TabControl1.SelectedTab.Tag.ToString & "</TITLE>")
+                 "<TITLE>About " & CStr(TabControl1.SelectedTab.Tag) & "</TITLE>")
 
 
             Print(1, " </HEAD>")
             Print(1, " <BODY><FONT FACE=Verdana SIZE=""2"">")
-            Print(1, "<b>About " & TabControl1.SelectedTab.Tag.ToString & "<br>")
+            Print(1, "<b>About " & CStr(TabControl1.SelectedTab.Tag) & "<br>")
             Print(1, "Created at " & Now.ToString & "<p></p>")
 
             Print(1, "<table width=80% border=0 noshade>" & vbCrLf)

@@ -127,7 +127,8 @@ Partial Public Class frmWatcherInfo
     Private Sub PictureBox2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox2.MouseUp
         AppSettings.EventsWindowWidth = Me.Width
         AppSettings.EventsWindowHeight = Me.Height
-        Timer1.Enabled = True
+        ' The fade goes on only when a disappear delay is set, as when the window is shown.
+        Timer1.Enabled = AppSettings.EvntWindowDisappear <> 0
     End Sub
 
     Private Sub MenuItem4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HideToolStripMenuItem.Click
@@ -157,6 +158,7 @@ Partial Public Class frmWatcherInfo
                     .Top = Label1.Top + Label1.Height + 2
                 End With
             End If
+            .Dispose()
         End With
     End Sub
 

@@ -304,10 +304,9 @@ int NtQuerySystemInformation(int cls, void *buf, uint32_t len, uint32_t *retlen)
         memset(buf, 0, len);
         FILE *f = fopen("/proc/stat", "r");
         if (f) {
-            if (fscanf(f, "cpu %llu %llu %llu %llu %llu", &user, &nice, &sys, &idle, &iowait) >= 4) {
-                long cpus = sysconf(_SC_NPROCESSORS_ONLN);
-                v[0] = (long long)((idle + iowait) * (10000000ULL / sysconf(_SC_CLK_TCK)) / (cpus > 0 ? cpus : 1));
-            }
+            /* as on Windows, the idle time of all processors added up */
+            if (fscanf(f, "cpu %llu %llu %llu %llu %llu", &user, &nice, &sys, &idle, &iowait) >= 4)
+                v[0] = (long long)((idle + iowait) * (10000000ULL / sysconf(_SC_CLK_TCK)));
             fclose(f);
         }
         f = fopen("/proc/diskstats", "r");
@@ -486,8 +485,8 @@ int QueryServiceConfigW(intptr_t h, void *buf, int size, int *needed)
     size_t bytes = sizeof(QUERY_SERVICE_CONFIG);
     if (found)
         bytes += (to_utf16(found->path, NULL) + to_utf16("", NULL) * 2 + to_utf16(found->account, NULL) + to_utf16(found->display, NULL)) * sizeof(WCHAR);
-    *needed = (int)bytes;
-    if (!buf || (size_t)size < bytes) return 0;
+    /* as on Windows, the needed size is told only when the buffer is too small */
+    if (!buf || (size_t)size < bytes) { *needed = (int)bytes; errno = 122; return 0; } /* ERROR_INSUFFICIENT_BUFFER */
     QUERY_SERVICE_CONFIG *q = buf;
     memset(q, 0, sizeof *q);
     if (!found) return 0;
@@ -584,6 +583,7 @@ static int read_shares(ShareLine **out)
         if (sscanf(line, "share|%255[^|]|%lld|%255[^|]|%511[^\n]", l->share, &l->type, l->a, l->b) >= 2) n++;
         else if (sscanf(line, "share|%255[^|]|%lld||%511[^\n]", l->share, &l->type, l->b) >= 2) n++;
         else if (sscanf(line, "conn|%255[^|]|%255[^|]|%511[^|]|%d|%d", l->share, l->a, l->b, &l->opens, &l->seconds) >= 3) { l->conn = 1; n++; }
+        else if (sscanf(line, "conn|%255[^|]||%511[^|]|%d|%d", l->share, l->b, &l->opens, &l->seconds) >= 2) { l->conn = 1; n++; } /* no user */
         else { l->conn = -1; n++; } /* kept as it is when the file is written again */
     }
     if (f) fclose(f);
@@ -690,7 +690,12 @@ static int remove_share_lines(int (*drop)(ShareLine *, const char *), const char
 }
 
 static int is_share(ShareLine *l, const char *name) { return l->conn >= 0 && strcmp(l->share, name) == 0; }
-static int is_user(ShareLine *l, const char *user) { return l->conn == 1 && strcmp(l->a, user) == 0; }
+/* A session goes when it is the client's (given as \\NAME) and the user's; an empty one matches all. */
+static const char *del_client, *del_user;
+static int is_session(ShareLine *l, const char *unused)
+{
+    return l->conn == 1 && (!*del_client || strcmp(l->b, del_client) == 0) && (!*del_user || strcmp(l->a, del_user) == 0);
+}
 
 /* Mono passes a Declare's ByVal String as UTF-8 (VBByRefStr), in a Unicode Declare too. */
 int NetShareDel(const char *server, const char *netname, int reserved)
@@ -700,7 +705,9 @@ int NetShareDel(const char *server, const char *netname, int reserved)
 
 int NetSessionDel(const char *server, const char *client, const char *user)
 {
-    return remove_share_lines(is_user, user ? user : "") ? 0 : 2312; /* NERR_ClientNameNotFound */
+    del_client = client ? client + strspn(client, "\\") : "";
+    del_user = user ? user : "";
+    return remove_share_lines(is_session, "") ? 0 : 2312; /* NERR_ClientNameNotFound */
 }
 
 /* ---- iphlpapi: the machine's IPv4 TCP connections ---- */
@@ -820,6 +827,7 @@ int mciSendStringA(const char *command, char *ret, int retlen, int callback)
         snprintf(path, sizeof path, "%.*s", (int)(a - command - 5), command + 5);
         for (char *c = path; *c; c++) if (*c == '\\') *c = '/';  /* the program's Windows paths */
         if (stat(path, &st) != 0) return 275; /* MCIERR_FILE_NOT_FOUND */
+        if (st.st_size == 0) return 296;      /* MCIERR_INVALID_FILE: nothing in it to play */
         memset(&mci, 0, sizeof mci);
         snprintf(mci.alias, sizeof mci.alias, "%s", a + 7);
         mci.length = st.st_size / 16;

@@ -30,7 +30,8 @@ Public Class ListFormTests
     <Fact>
     Public Sub PauseActsOnTheSelectedServiceAndADriverCannotBePaused()
         Dim dir As String = StandIn("Spooler|Print Spooler|16|4|C:\spoolsv.exe|LocalSystem" & vbLf &
-                                    "Tcpip|TCP/IP Protocol Driver|1|4|\SystemRoot\System32\drivers\tcpip.sys|" & vbLf, "")
+                                    "Tcpip|TCP/IP Protocol Driver|1|4|\SystemRoot\System32\drivers\tcpip.sys|" & vbLf &
+                                    "Dhcp|DHCP Client|32|4|C:\svchost.exe|LocalService" & vbLf, "")
         Using f As New frmCurrServices
             f.Show()
             f.lvCurrent.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Tcpip").Selected = True
@@ -41,6 +42,12 @@ Public Class ListFormTests
             Assert.True(f.btnPause.Enabled)
             Assert.Equal(0, AnswerBoxes(Sub() f.btnPause.PerformClick(), DialogResult.OK))
             Assert.Contains("Spooler|Print Spooler|16|7|C:\spoolsv.exe|LocalSystem", File.ReadAllText(Path.Combine(dir, "services.txt")))
+            ' The service has gone before its row: no button acts on another service.
+            File.WriteAllText(Path.Combine(dir, "services.txt"), "Dhcp|DHCP Client|32|4|C:\svchost.exe|LocalService" & vbLf)
+            f.lvCurrent.SelectedItems(0).Selected = False
+            f.lvCurrent.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Spooler").Selected = True
+            Assert.False(f.btnPause.Enabled)
+            Assert.False(f.btnStop.Enabled)
             f.Close()
         End Using
     End Sub
@@ -75,6 +82,20 @@ Public Class ListFormTests
             f.Close()
         End Using
         Assert.Equal("", File.ReadAllText(Path.Combine(dir, "shares.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub ClosingAConnectionEndsTheSessionsOfItsComputerOnly()
+        Dim dir As String = StandIn("", "share|Public|0||C:\Public" & vbLf & "conn|Public||LAPTOP1|1|10" & vbLf & "conn|Public||LAPTOP2|1|10" & vbLf)
+        Using f As New frmCurrentShares
+            f.Show()
+            f.lvCurrent.Items(0).Selected = False
+            f.lvCurrent.Items(2).Selected = True
+            Assert.Equal("LAPTOP2", f.lvCurrent.SelectedItems(0).SubItems(4).Text)
+            Assert.Equal(1, AnswerBoxes(Sub() f.btnConnClose.PerformClick(), DialogResult.Yes))
+            f.Close()
+        End Using
+        Assert.Equal("share|Public|0||C:\Public" & vbLf & "conn|Public||LAPTOP1|1|10" & vbLf, File.ReadAllText(Path.Combine(dir, "shares.txt")))
     End Sub
 
     <Fact>

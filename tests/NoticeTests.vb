@@ -17,10 +17,13 @@ Public Class NoticeTests
         With AppSettings.EvntLowMemory
             .MailEnabled = True
             .MailServer = "127.0.0.1"
+            .MailFrom = "pc@example.com"
+            .MailTo = "admin@example.com"
+            .MailSubject = "notice"
         End With
         AppSettings.EvntProcessExit.MailFrom = "pc@example.com"
-        AppSettings.EvntProcessExit.MailTo = "admin@example.com"
-        AppSettings.EvntProcessExit.MailSubject = "notice"
+        AppSettings.EvntProcessExit.MailTo = "processes@example.com"
+        AppSettings.EvntProcessExit.MailSubject = "process"
         aSysUsage._memory = 10 * 1024 * 1024
         Dim job As New Thread(AddressOf watcher.DoMonkeyJob)
         Try
@@ -33,6 +36,89 @@ Public Class NoticeTests
             listener.Stop()
             AppSettings.EvntLowMemory.MailEnabled = False
             AppSettings.EvntLowMemory.MailServer = ""
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs raise with mail on for the event kind of settings and returns the mails that arrive; the
+    ''' process-exit settings name another address.
+    ''' </summary>
+    Private Function MailOf(ByVal settings As AppSettings.EventSettings, ByVal raise As Action) As String
+        Dim received As New Text.StringBuilder
+        Dim listener As New TcpListener(IPAddress.Loopback, 25)
+        listener.Start()
+        Dim server As New Thread(Sub()
+                                     Try
+                                         Do
+                                             Dim mail As String = ReceiveOneMail(listener)
+                                             SyncLock received
+                                                 received.Append(mail)
+                                             End SyncLock
+                                         Loop
+                                     Catch ex As Exception ' the listener has stopped
+                                     End Try
+                                 End Sub)
+        server.Start()
+        With settings
+            .MailEnabled = True
+            .MailServer = "127.0.0.1"
+            .MailFrom = "pc@example.com"
+            .MailTo = "own@example.com"
+            .MailSubject = "own"
+        End With
+        AppSettings.EvntProcessExit.MailFrom = "pc@example.com"
+        AppSettings.EvntProcessExit.MailTo = "processes@example.com"
+        Try
+            raise()
+            Assert.True(WaitFor(Function() received.Length > 0, 10))
+            settings.MailEnabled = False
+            listener.Stop()
+            server.Join()
+            Return received.ToString()
+        Finally
+            settings.MailEnabled = False
+            listener.Stop()
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub EachEventKindIsMailedWithItsOwnSettings()
+        Dim dhcp As String = "Dhcp|DHCP Client|32|4|C:\svchost.exe|LocalService" & vbLf
+        Dim dir As String = StandIn("Spooler|Print Spooler|16|4|C:\spoolsv.exe|LocalSystem" & vbLf & dhcp, "share|Public|0||C:\Public" & vbLf)
+        Dim shares As New clsShareWatcher With {.ContinueMonitoring = True}
+        Dim services As New clsServiceWatcher With {.ContinueMonitoring = True}
+        Dim jobs() As Thread = {New Thread(AddressOf shares.DoMonkeyJob), New Thread(AddressOf services.DoMonkeyJob)}
+        Dim network As New clsTCPWatcher__
+        Dim listener As New TcpListener(IPAddress.Loopback, 0), client As New TcpClient()
+        Try
+            Array.ForEach(jobs, Sub(j) j.Start())
+            Thread.Sleep(700) ' both take their first list
+            Dim add As Action = Sub() File.AppendAllText(Path.Combine(dir, "shares.txt"), "conn|Public|bob|PC2|1|5" & vbLf)
+            Assert.Contains("RCPT TO:<own@example.com>", MailOf(AppSettings.EvntShareOpen, add))
+            Dim remove As Action = Sub() File.WriteAllText(Path.Combine(dir, "shares.txt"), "share|Public|0||C:\Public" & vbLf)
+            Assert.Contains("RCPT TO:<own@example.com>", MailOf(AppSettings.EvntShareClose, remove))
+            Dim exits As Action = Sub() File.WriteAllText(Path.Combine(dir, "services.txt"), dhcp)
+            Assert.Contains("RCPT TO:<own@example.com>", MailOf(AppSettings.EvntServiceState, exits))
+            Dim starts As Action = Sub() File.AppendAllText(Path.Combine(dir, "services.txt"), "W32Time|Windows Time|32|4|C:\svchost.exe|LocalService" & vbLf)
+            Assert.Contains("RCPT TO:<own@example.com>", MailOf(AppSettings.EvntServiceState, starts))
+            network.CheckConnections()
+            listener.Start()
+            Dim connect As Action = Sub()
+                                        client.Connect(IPAddress.Loopback, CType(listener.LocalEndpoint, IPEndPoint).Port)
+                                        network.CheckConnections()
+                                    End Sub
+            Assert.Contains("RCPT TO:<own@example.com>", MailOf(AppSettings.EvntNetworkOpen, connect))
+            Dim close As Action = Sub()
+                                      client.Close()
+                                      listener.Stop()
+                                      Thread.Sleep(200)
+                                      network.CheckConnections()
+                                  End Sub
+            Assert.Contains("RCPT TO:<own@example.com>", MailOf(AppSettings.EvntNetworkClose, close))
+        Finally
+            shares.ContinueMonitoring = False
+            services.ContinueMonitoring = False
+            listener.Stop()
         End Try
     End Sub
 
@@ -94,6 +180,21 @@ Public Class NoticeTests
         Thread.Sleep(200)
         watcher.CheckConnections()
         Assert.Contains("Connection to <UNREGISTERED COPY> closed", messages)
+    End Sub
+
+    <Fact>
+    Public Sub PopupResizedWithoutADisappearDelayStaysShown()
+        StandIn("", "")
+        AppSettings.EvntWindowDisappear = 0
+        Using popup As New frmWatcherInfo
+            Try
+                popup.ShowEvent.Invoke("Process SLEEP started.")
+                CallPrivate(popup, "PictureBox2_MouseUp", popup.PictureBox2, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                Assert.False(popup.Timer1.Enabled)
+            Finally
+                AppSettings.EvntWindowDisappear = 10
+            End Try
+        End Using
     End Sub
 
     <Fact>

@@ -51,6 +51,42 @@ Public Class ScreenTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ProcessDetailsOfAProcessThatExitedDescribeNoOtherProcess()
+        StandIn("", "")
+        Dim p As Process = Process.Start("sleep", "30")
+        Using f As New frmProcessInfo
+            f.Show()
+            f.ProcessID = p.Id
+            Assert.Equal("About sleep", f.Text)
+            p.Kill()
+            p.WaitForExit()
+            ' It has exited: nothing of another process is shown or saved.
+            f.ProcessID = p.Id
+            Assert.Equal("About ...", f.Text)
+            Assert.Equal("N/A", f.txtExePath.Text)
+            Assert.Equal(0, AnswerBoxes(Sub() CallPrivate(f, "btnInfo_Click", f.btnInfo, EventArgs.Empty), DialogResult.OK))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ServiceDetailsShowTheServiceAskedForLast()
+        StandIn("Spooler|Print Spooler|16|4|C:\spoolsv.exe|LocalSystem|Queues print jobs" & vbLf &
+                "Dhcp|DHCP Client|32|4|C:\svchost.exe|LocalService|Leases addresses" & vbLf, "")
+        Using f As New frmServiceInfo
+            f.Show()
+            ' Mono's WebBrowser keeps no page, so the page is taken as the work completes.
+            Dim pages As New List(Of String)
+            AddHandler f.BackgroundWorker1.RunWorkerCompleted, Sub(sender, e) If Not e.Cancelled Then pages.Add(CStr(e.Result))
+            For Each name As String In {"Spooler", "Dhcp"}
+                f._aESS = New ENUM_SERVICE_STATUS With {.lpServiceName = name, .dwServiceType = 16}
+                f.DisplayServiceInfo()
+            Next
+            Assert.True(WaitFor(Function() pages.Count = 1 AndAlso Not f.BackgroundWorker1.IsBusy))
+            Assert.Contains("Leases addresses", pages.Last())
+        End Using
+    End Sub
+
     ''' <summary>
     ''' An mp3 file of 16,000 bytes (one second at 128 kbit/s) ending in an ID3v1 tag.
     ''' </summary>
@@ -65,10 +101,10 @@ Public Class ScreenTests
     Public Sub MusicPlayerLoadsItsPlaylistAndPlaysThroughTheMainWindowItems()
         Dim dir As String = StandIn("", "")
         WriteMp3(Path.Combine(dir, "one.mp3"), "First song")
-        WriteMp3(Path.Combine(dir, "two.mp3"), "Second song")
+        WriteMp3(Path.Combine(dir, "TWO.MP3"), "Second song")
         Dim playlist As String = Path.Combine(Application.StartupPath, "player.playlist")
         ' The program's paths are Windows paths (MONO_IOMAP=all maps them here).
-        File.WriteAllLines(playlist, {"one.mp3", "two.mp3", "gone.mp3"}.Select(Function(n) Path.Combine(dir, n).Replace("/", "\")).ToArray())
+        File.WriteAllLines(playlist, {"one.mp3", "TWO.MP3", "gone.mp3"}.Select(Function(n) Path.Combine(dir, n).Replace("/", "\")).ToArray())
         Dim main As frmInformer = informer.My.MyProject.Forms.frmInformer
         Dim player As frmMP3 = informer.My.MyProject.Forms.frmMP3
         Try
@@ -84,13 +120,51 @@ Public Class ScreenTests
             Assert.Equal("Music player - paused", player.Text)
             main.mnuNext.PerformClick()
             Assert.Equal(1, player.lvPlayList.SelectedIndices(0))
-            Assert.EndsWith("two.mp3", player.ToolStripStatusLabel2.Text)
+            Assert.EndsWith("TWO.MP3", player.ToolStripStatusLabel2.Text)
             Assert.True(WaitFor(Function() player.lvPlayList.SelectedIndices(0) = 0, 4))
         Finally
             player.Close()
             main.Close()
             File.Delete(playlist)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub MusicPlayerDropsMissingFilesTillNoneIsLeft()
+        Dim dir As String = StandIn("", "")
+        Dim files() As String = {"one.mp3", "two.mp3", "three.mp3"}.Select(Function(n) Path.Combine(dir, n)).ToArray()
+        Array.ForEach(files, Sub(n) WriteMp3(n, "Song"))
+        Dim playlist As String = Path.Combine(Application.StartupPath, "player.playlist")
+        File.WriteAllLines(playlist, files.Take(2).Select(Function(n) n.Replace("/", "\")).ToArray())
+        Using player As New frmMP3
+            Try
+                player.Show()
+                ' A file the device cannot open has no length.
+                File.WriteAllBytes(files(0), {})
+                player.btnPlay_Click(Nothing, EventArgs.Empty)
+                Assert.Equal(0, player.tbPlay.Maximum)
+                player.Timer1.Enabled = False
+                ' In random order every entry has gone.
+                player.chkRandom.Checked = True
+                File.Delete(files(0))
+                File.Delete(files(1))
+                player.btnNext_Click(Nothing, EventArgs.Empty)
+                Assert.Equal(0, player.lvPlayList.Items.Count)
+                ' The only entry has gone when it is played.
+                CallPrivate(player, "PushToListView", CObj(New String() {files(2)}))
+                File.Delete(files(2))
+                player.btnPlay_Click(Nothing, EventArgs.Empty)
+                Assert.Equal(0, player.lvPlayList.Items.Count)
+                ' The only entry is deleted.
+                WriteMp3(files(2), "Song")
+                CallPrivate(player, "PushToListView", CObj(New String() {files(2)}))
+                Assert.Equal(1, AnswerBoxes(Sub() CallPrivate(player, "lvPlayList_KeyUp", player, New KeyEventArgs(Keys.Delete)), DialogResult.Yes))
+                Assert.Equal("Items - 0", player.ToolStripStatusLabel1.Text)
+            Finally
+                player.Close()
+                File.Delete(playlist)
+            End Try
+        End Using
     End Sub
 
 End Class

@@ -1,3 +1,4 @@
+Imports System.Text.RegularExpressions
 Imports informer
 
 Public Class StartTests
@@ -11,6 +12,10 @@ Public Class StartTests
             Assert.NotNull(ProcessWatchMachine)
             Assert.True(WaitFor(Function() main.lblProcesses.Text Like "Processes: [1-9]*Threads: [1-9]*"), main.lblProcesses.Text)
             Assert.Matches("^CPU: -?\d+ %$", main.lblCPU.Text)
+            ' Over a whole interval, the idle time of every processor counts against the elapsed
+            ' time of each.
+            WaitFor(Function() False, 1.5)
+            Assert.InRange(CInt(main.lblCPU.Text.Split(" "c)(1)), -5, 100)
             Assert.Matches("^Free memory: [\d,]+ MB$", main.lblMemory.Text)
         Finally
             main.Close()
@@ -30,8 +35,12 @@ Public Class StartTests
             Dim p As Process = Process.Start("sleep", "30")
             Assert.True(WaitFor(Function() popup.txtEvents.Text.Contains("Process SLEEP started.")), popup.txtEvents.Text)
             Assert.True(popup.Visible)
+            ' A second instance starts, and the first exits while the second runs on.
+            Dim second As Process = Process.Start("sleep", "30")
+            Assert.True(WaitFor(Function() Regex.Matches(popup.txtEvents.Text, "Process SLEEP started\.").Count = 2), popup.txtEvents.Text)
             p.Kill()
             Assert.True(WaitFor(Function() popup.txtEvents.Text.Contains("Process SLEEP exited.")), popup.txtEvents.Text)
+            second.Kill()
         Finally
             main.Close()
         End Try
