@@ -170,6 +170,8 @@ Friend Class clsServiceWatcher
 
             'проверяем сервисы на их "выход"
             For Each aESS In CurrServices
+                ' Reset here too, so an empty new list leaves no value of the pass before.
+                serviceisnew = False
                 'проверяем не запущены ли они до сих пор, и просто изменили свой статус
                 For Each bESS In NewServices
                     ' Reset for each candidate. A name match sets it and leaves the loop, so

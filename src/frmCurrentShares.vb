@@ -65,10 +65,10 @@ Friend Class frmCurrentShares
         Dim ci As clsShareWatcher.ShareInfo
         lvCurrent.Items.Clear()
         For Each ci In ciArray
-            ' The hidden ID column holds the share name plus the user name, e.g. "Docs" & "user1"
-            ' gives "Docsuser1". ShareEventHandler finds rows by this key, so every place that
-            ' builds a row must form it the same way.
-            lvi = New ListViewItem(ci.si502.netname & ci.ci1.coni1_username)
+            ' The hidden ID column holds the share name and the client's computer name, as the
+            ' watcher's key, e.g. "Docs" & "\" & "PC1" gives "Docs\PC1". ShareEventHandler finds
+            ' rows by this key, so every place that builds a row must form it the same way.
+            lvi = New ListViewItem(ci.si502.netname & "\" & ci.ci1.coni1_netname)
             lvi.SubItems.Add(ci.si502.netname)
             lvi.SubItems.Add(ShareType(ci.si502.type))
             lvi.SubItems.Add(ci.ci1.coni1_username)
@@ -92,7 +92,7 @@ Friend Class frmCurrentShares
         With si
             ' Any event other than "open" is applied to an existing row found by its key.
             If evnt = "open" Then
-                lvi = New ListViewItem(.si502.netname & .ci1.coni1_username)
+                lvi = New ListViewItem(.si502.netname & "\" & .ci1.coni1_netname)
                 lvi.SubItems.Add(.si502.netname)
                 lvi.SubItems.Add(ShareType(.si502.type))
                 lvi.SubItems.Add(.ci1.coni1_username)
@@ -107,7 +107,7 @@ Friend Class frmCurrentShares
             Else
                 Dim lvfi As LVFINDINFO
                 lvfi.flags = LVFI_STRING
-                lvfi.psz = .si502.netname & .ci1.coni1_username
+                lvfi.psz = .si502.netname & "\" & .ci1.coni1_netname
                 lvfi.lParam = 0
                 lvfi.pt.X = 0
                 lvfi.pt.Y = 0

@@ -58,7 +58,7 @@ Public Class ListFormTests
         Using f As New frmCurrentShares
             f.Show()
             Assert.Equal(2, f.lvCurrent.Items.Count)
-            Assert.Equal({"Publicalice", "Public", "DISK", "alice", "LAPTOP1", "2", "C:\Users\Public"},
+            Assert.Equal({"Public\LAPTOP1", "Public", "DISK", "alice", "LAPTOP1", "2", "C:\Users\Public"},
                          f.lvCurrent.Items(1).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text).ToArray())
             WaitFor(Function() False, 1) ' the watcher takes its first list
             File.AppendAllText(Path.Combine(dir, "shares.txt"), "share|Music|0||D:\Music" & vbLf)
@@ -93,6 +93,8 @@ Public Class ListFormTests
             f.lvCurrent.Items(2).Selected = True
             Assert.Equal("LAPTOP2", f.lvCurrent.SelectedItems(0).SubItems(4).Text)
             Assert.Equal(1, AnswerBoxes(Sub() f.btnConnClose.PerformClick(), DialogResult.Yes))
+            Assert.True(WaitFor(Function() f.lvCurrent.Items.Count = 2), Rows(f.lvCurrent))
+            Assert.Equal({"", "LAPTOP1"}, f.lvCurrent.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(4).Text).ToArray())
             f.Close()
         End Using
         Assert.Equal("share|Public|0||C:\Public" & vbLf & "conn|Public||LAPTOP1|1|10" & vbLf, File.ReadAllText(Path.Combine(dir, "shares.txt")))

@@ -83,8 +83,7 @@ Public Class NoticeTests
 
     <Fact>
     Public Sub EachEventKindIsMailedWithItsOwnSettings()
-        Dim dhcp As String = "Dhcp|DHCP Client|32|4|C:\svchost.exe|LocalService" & vbLf
-        Dim dir As String = StandIn("Spooler|Print Spooler|16|4|C:\spoolsv.exe|LocalSystem" & vbLf & dhcp, "share|Public|0||C:\Public" & vbLf)
+        Dim dir As String = StandIn("Spooler|Print Spooler|16|4|C:\spoolsv.exe|LocalSystem" & vbLf, "share|Public|0||C:\Public" & vbLf)
         Dim shares As New clsShareWatcher With {.ContinueMonitoring = True}
         Dim services As New clsServiceWatcher With {.ContinueMonitoring = True}
         Dim jobs() As Thread = {New Thread(AddressOf shares.DoMonkeyJob), New Thread(AddressOf services.DoMonkeyJob)}
@@ -97,7 +96,7 @@ Public Class NoticeTests
             Assert.Contains("RCPT TO:<own@example.com>", MailOf(AppSettings.EvntShareOpen, add))
             Dim remove As Action = Sub() File.WriteAllText(Path.Combine(dir, "shares.txt"), "share|Public|0||C:\Public" & vbLf)
             Assert.Contains("RCPT TO:<own@example.com>", MailOf(AppSettings.EvntShareClose, remove))
-            Dim exits As Action = Sub() File.WriteAllText(Path.Combine(dir, "services.txt"), dhcp)
+            Dim exits As Action = Sub() File.WriteAllText(Path.Combine(dir, "services.txt"), "")
             Assert.Contains("RCPT TO:<own@example.com>", MailOf(AppSettings.EvntServiceState, exits))
             Dim starts As Action = Sub() File.AppendAllText(Path.Combine(dir, "services.txt"), "W32Time|Windows Time|32|4|C:\svchost.exe|LocalService" & vbLf)
             Assert.Contains("RCPT TO:<own@example.com>", MailOf(AppSettings.EvntServiceState, starts))
