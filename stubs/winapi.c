@@ -580,7 +580,7 @@ static int read_shares(ShareLine **out)
         ShareLine *l = &s[n];
         memset(l, 0, sizeof *l);
         snprintf(l->line, sizeof l->line, "%s", line);
-        if (sscanf(line, "share|%255[^|]|%lld|%255[^|]|%511[^\n]", l->share, &l->type, l->a, l->b) >= 2) n++;
+        if (sscanf(line, "share|%255[^|]|%lld|%255[^|]|%511[^\n]", l->share, &l->type, l->a, l->b) >= 3) n++;
         else if (sscanf(line, "share|%255[^|]|%lld||%511[^\n]", l->share, &l->type, l->b) >= 2) n++;
         else if (sscanf(line, "conn|%255[^|]|%255[^|]|%511[^|]|%d|%d", l->share, l->a, l->b, &l->opens, &l->seconds) >= 3) { l->conn = 1; n++; }
         else if (sscanf(line, "conn|%255[^|]||%511[^|]|%d|%d", l->share, l->b, &l->opens, &l->seconds) >= 2) { l->conn = 1; n++; } /* no user */
