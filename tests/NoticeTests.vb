@@ -8,33 +8,15 @@ Public Class NoticeTests
     <Fact>
     Public Sub LowMemoryNoticeIsMailedToTheServer()
         StandIn("", "")
-        Dim received As String = Nothing
-        Dim listener As New TcpListener(IPAddress.Loopback, 25)
-        listener.Start()
-        Dim server As New Thread(Sub() received = ReceiveOneMail(listener))
-        server.Start()
         Dim watcher As New clsMemoryWatcher
-        With AppSettings.EvntLowMemory
-            .MailEnabled = True
-            .MailServer = "127.0.0.1"
-            .MailFrom = "pc@example.com"
-            .MailTo = "admin@example.com"
-            .MailSubject = "notice"
-        End With
-        AppSettings.EvntProcessExit.MailFrom = "pc@example.com"
-        AppSettings.EvntProcessExit.MailTo = "processes@example.com"
-        AppSettings.EvntProcessExit.MailSubject = "process"
         aSysUsage._memory = 10 * 1024 * 1024
         Dim job As New Thread(AddressOf watcher.DoMonkeyJob)
         Try
-            job.Start()
-            Assert.True(server.Join(10000))
+            Dim received As String = MailOf(AppSettings.EvntLowMemory, AddressOf job.Start)
             Assert.Contains("LOW MEMORY! Memory available - 10 Mb.", received)
-            Assert.Contains("RCPT TO:<admin@example.com>", received)
+            Assert.Contains("RCPT TO:<own@example.com>", received)
         Finally
             watcher._continue = False
-            listener.Stop()
-            AppSettings.EvntLowMemory.MailEnabled = False
             AppSettings.EvntLowMemory.MailServer = ""
         End Try
     End Sub
