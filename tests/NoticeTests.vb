@@ -17,7 +17,6 @@ Public Class NoticeTests
             Assert.Contains("RCPT TO:<own@example.com>", received)
         Finally
             watcher._continue = False
-            AppSettings.EvntLowMemory.MailServer = ""
         End Try
     End Sub
 
@@ -53,14 +52,13 @@ Public Class NoticeTests
         Try
             raise()
             Assert.True(WaitFor(Function() received.Length > 0, 10))
-            settings.MailEnabled = False
-            listener.Stop()
-            server.Join()
-            Return received.ToString()
         Finally
             settings.MailEnabled = False
+            settings.MailServer = ""
             listener.Stop()
         End Try
+        server.Join()
+        Return received.ToString()
     End Function
 
     <Fact>
