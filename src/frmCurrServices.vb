@@ -291,7 +291,7 @@ Partial Class frmCurrServices
     ''' Acts on the controller from the last selection. Failures are shown to the user instead of
     ''' thrown.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPause.Click
+    Private Sub btnPause_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPause.Click
         Try
             msvc.Pause()
         Catch ex As Exception

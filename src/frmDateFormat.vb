@@ -41,11 +41,11 @@ Public Class frmDateFormat
     End Sub
 
 
-    Private Sub frmCurrentBase_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
+    Private Sub frmDateFormat_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
         Me.Opacity = 0.7
     End Sub
 
-    Private Sub frmCurrentBase_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+    Private Sub frmDateFormat_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         Me.Opacity = 1
     End Sub
 End Class

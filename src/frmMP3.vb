@@ -665,11 +665,11 @@ Public Class frmMP3
   ShowPlayingState()
  End Sub
 
- Private Sub frmCurrentBase_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
+ Private Sub frmMP3_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
   Opacity = 0.7
  End Sub
 
- Private Sub frmCurrentBase_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+ Private Sub frmMP3_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
   Opacity = 1
  End Sub
 

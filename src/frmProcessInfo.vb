@@ -306,12 +306,12 @@ Public Class frmProcessInfo
         End Select
     End Sub
 
-    Private Sub frmCurrentBase_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
+    Private Sub frmProcessInfo_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
         ' The form is shown at 70% opacity while resizing and restored when resizing ends.
         Me.Opacity = 70 / 100
     End Sub
 
-    Private Sub frmCurrentBase_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+    Private Sub frmProcessInfo_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         Me.Opacity = 1
     End Sub
 

@@ -511,13 +511,13 @@ Public Class frmProcesses
         Me.TopMost = chkTopMost.Checked
     End Sub
 
-    Private Sub frmCurrentBase_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
+    Private Sub frmProcesses_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
         ' ResizeBegin is also raised when the window is dragged, so the form is see-through while
         ' moving.
         Me.Opacity = 0.7
     End Sub
 
-    Private Sub frmCurrentBase_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+    Private Sub frmProcesses_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         Me.Opacity = NumericUpDown1.Value / 100
     End Sub
 

@@ -185,12 +185,12 @@ Public Class frmServiceInfo
 
 #Region "Init and end"
 
-    Private Sub frmCurrentBase_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
+    Private Sub frmServiceInfo_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
         ' The form is made translucent while resizing and restored to opaque in ResizeEnd.
         Me.Opacity = 0.7
     End Sub
 
-    Private Sub frmCurrentBase_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+    Private Sub frmServiceInfo_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         Me.Opacity = 1
     End Sub
 

@@ -170,11 +170,11 @@ Public Class frmSystem
 
     End Sub
 
-    Private Sub frmCurrentBase_ResizeBegin(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.ResizeBegin
+    Private Sub frmSystem_ResizeBegin(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.ResizeBegin
         Me.Opacity = 0.7
     End Sub
 
-    Private Sub frmCurrentBase_ResizeEnd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.ResizeEnd
+    Private Sub frmSystem_ResizeEnd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.ResizeEnd
         Me.Opacity = 1
     End Sub
 

@@ -131,11 +131,11 @@ Partial Public Class frmWatcherInfo
         Timer1.Enabled = AppSettings.EvntWindowDisappear <> 0
     End Sub
 
-    Private Sub MenuItem4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HideToolStripMenuItem.Click
+    Private Sub HideToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HideToolStripMenuItem.Click
         Me.Visible = False
     End Sub
 
-    Private Sub MenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FontColorToolStripMenuItem.Click
+    Private Sub FontColorToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FontColorToolStripMenuItem.Click
         With New frmSettings(fInformer)
             .TabControl1.SelectedTab = .TabPage3
 
@@ -162,7 +162,7 @@ Partial Public Class frmWatcherInfo
         End With
     End Sub
 
-    Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
+    Private Sub CopyToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
         ' The text box has shortcuts disabled, so copying goes through this menu item.
         Clipboard.SetDataObject(txtEvents.SelectedText)
     End Sub
