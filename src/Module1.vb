@@ -147,7 +147,7 @@ Module Module1
         pwm.ContinueMonitoring = True
         AddHandler pwm.ProcessStart, AddressOf ShowNotice
         AddHandler pwm.ProcessExit, AddressOf ShowNotice
-        AddHandler pwm.ProcessStateChagedPID, _
+        AddHandler pwm.ProcessStateChangedPID, _
             Sub(p, action) OnOpenForms(Of frmProcesses)(Sub(f) f.ProcessChangeHandler.Invoke(p, action))
         ' Under Mono a process that exits while the watcher reads it throws on the watcher's
         ' thread; the watcher then starts again with a new first list.

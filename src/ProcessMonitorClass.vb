@@ -24,7 +24,7 @@ Friend Class ProcessMonitorClass
 
     Friend Event ProcessStart(ByVal msg As String)
     Friend Event ProcessExit(ByVal msg As String)
-    Friend Event ProcessStateChagedPID(ByVal p As frmProcesses.ProcessInfo, ByVal action As frmProcesses.ProcAction)
+    Friend Event ProcessStateChangedPID(ByVal p As frmProcesses.ProcessInfo, ByVal action As frmProcesses.ProcAction)
 
     Public Property ContinueMonitoring() As Boolean
         Get
@@ -116,14 +116,14 @@ Friend Class ProcessMonitorClass
                         (aP.HandlesCount <> pi.HandlesCount) OrElse _
                         (aP.ProcessorTime <> pi.ProcessorTime) OrElse _
                         (aP.MemoryUsage <> pi.MemoryUsage) Then
-                            RaiseEvent ProcessStateChagedPID(aP, frmProcesses.ProcAction.procChanged)
+                            RaiseEvent ProcessStateChangedPID(aP, frmProcesses.ProcAction.procChanged)
                         End If
                         Exit For
                     End If
                 Next
                 If blFnd = False Then
                     'procStarted
-                    RaiseEvent ProcessStateChagedPID(aP, frmProcesses.ProcAction.procStarted)
+                    RaiseEvent ProcessStateChangedPID(aP, frmProcesses.ProcAction.procStarted)
                     ' The name is searched as a substring of the whole Exclude string,
                     ' ignoring case. An Exclude value of "NOTEPAD" therefore also hides a
                     ' process named "NOTE".
@@ -161,7 +161,7 @@ Friend Class ProcessMonitorClass
                 If blFnd = False Then
                     'In case the current process was not found it obviously exited.
                     'procStopped
-                    RaiseEvent ProcessStateChagedPID(pi, frmProcesses.ProcAction.procExited)
+                    RaiseEvent ProcessStateChangedPID(pi, frmProcesses.ProcAction.procExited)
                     If ((AppSettings.EvntProcessExit.Exclude.ToUpper.IndexOf(pi.ProcessName.ToUpper) < 0) And AppSettings.EvntProcessExit.Enabled) Then
                         strEvent = "Process " & pi.ProcessName.ToUpper & " exited."
                         RaiseEvent ProcessExit(strEvent)
@@ -215,50 +215,50 @@ Friend Class ProcessMonitorClass
     ''' entry is checked before the loop because Thread32First already fills it.
     ''' </summary>
     Private Function ProcThreadsCount(ByVal procID As Integer) As Integer
-        Dim methodStruct2 As ModTHelper.THREADENTRY32
+        Dim threadEntry As ModTHelper.THREADENTRY32
         Dim ret As Int32
-        Dim hPid As IntPtr
-        methodStruct2 = New ModTHelper.THREADENTRY32
+        Dim hSnapshot As IntPtr
+        threadEntry = New ModTHelper.THREADENTRY32
         Dim iThreadCount As Integer = 0
 
         ' dwSize must be set before Thread32First, or the walk returns nothing.
-        methodStruct2.dwSize = Marshal.SizeOf(GetType(ModTHelper.THREADENTRY32))
-        hPid = ModTHelper.CreateToolhelp32Snapshot(4, 0)
-        ret = ModTHelper.Thread32First(hPid, methodStruct2)
-        If (ret <> 0) AndAlso (methodStruct2.th32OwnerProcessID = procID) Then
+        threadEntry.dwSize = Marshal.SizeOf(GetType(ModTHelper.THREADENTRY32))
+        hSnapshot = ModTHelper.CreateToolhelp32Snapshot(4, 0)
+        ret = ModTHelper.Thread32First(hSnapshot, threadEntry)
+        If (ret <> 0) AndAlso (threadEntry.th32OwnerProcessID = procID) Then
             iThreadCount = iThreadCount + 1
         End If
         Do While ret <> 0
-            ret = ModTHelper.Thread32Next(hPid, methodStruct2)
-            If (ret <> 0) AndAlso (methodStruct2.th32OwnerProcessID = procID) Then
+            ret = ModTHelper.Thread32Next(hSnapshot, threadEntry)
+            If (ret <> 0) AndAlso (threadEntry.th32OwnerProcessID = procID) Then
                 iThreadCount = iThreadCount + 1
             End If
         Loop
-        ModTHelper.CloseHandle(hPid)
+        ModTHelper.CloseHandle(hSnapshot)
         Return iThreadCount
     End Function
 
     Private Function ProcModulesCount(ByVal procID As Integer) As Integer
-        Dim methodStruct2 As ModTHelper.MODULEENTRY32
+        Dim moduleEntry As ModTHelper.MODULEENTRY32
         Dim ret As Int32, iModuleCount As Integer = 0
-        Dim hPid As IntPtr
+        Dim hSnapshot As IntPtr
 
-        methodStruct2 = New ModTHelper.MODULEENTRY32
-        methodStruct2.dwSize = Marshal.SizeOf(GetType(ModTHelper.MODULEENTRY32))
+        moduleEntry = New ModTHelper.MODULEENTRY32
+        moduleEntry.dwSize = Marshal.SizeOf(GetType(ModTHelper.MODULEENTRY32))
         ' This is the same walk as ProcThreadsCount, but the snapshot covers only procID's
         ' modules.
-        hPid = ModTHelper.CreateToolhelp32Snapshot(8, procID)
-        ret = ModTHelper.Module32First(hPid, methodStruct2)
-        If (ret <> 0) AndAlso (methodStruct2.th32ProcessID = procID) Then
+        hSnapshot = ModTHelper.CreateToolhelp32Snapshot(8, procID)
+        ret = ModTHelper.Module32First(hSnapshot, moduleEntry)
+        If (ret <> 0) AndAlso (moduleEntry.th32ProcessID = procID) Then
             iModuleCount = iModuleCount + 1
         End If
         Do While ret <> 0
-            ret = ModTHelper.Module32Next(hPid, methodStruct2)
-            If (ret <> 0) AndAlso (methodStruct2.th32ProcessID = procID) Then
+            ret = ModTHelper.Module32Next(hSnapshot, moduleEntry)
+            If (ret <> 0) AndAlso (moduleEntry.th32ProcessID = procID) Then
                 iModuleCount = iModuleCount + 1
             End If
         Loop
-        ModTHelper.CloseHandle(hPid)
+        ModTHelper.CloseHandle(hSnapshot)
         Return iModuleCount
     End Function
 
@@ -297,7 +297,7 @@ Friend Class ProcessMonitorClass
         Dim SysHandleInfo As New ModNtfunctions._SYSTEM_HANDLE_INFORMATION, iHandleCount As Integer = 0
         Dim dataSize As Integer, pSize As Integer, loopVar As Integer
         Dim offset As IntPtr, offsetLen As Integer
-        Dim ret As Integer, entrySize As Integer, pSHandleInfoBuf As IntPtr
+        Dim ret As Integer, entryCount As Integer, pSHandleInfoBuf As IntPtr
 
         dataSize = &H400  '<- 1024
         pSHandleInfoBuf = Marshal.AllocHGlobal(dataSize)
@@ -311,13 +311,13 @@ Friend Class ProcessMonitorClass
             ret = ModNtfunctions.NtQuerySystemInformation(16, pSHandleInfoBuf, dataSize, pSize)
         Loop
         ' The buffer starts with a 32-bit entry count, followed by fixed-size entries.
-        If ret = 0 Then entrySize = Marshal.ReadInt32(pSHandleInfoBuf) 'get the number of the handles to list
+        If ret = 0 Then entryCount = Marshal.ReadInt32(pSHandleInfoBuf) 'get the number of the handles to list
         offsetLen = Marshal.SizeOf(GetType(Int32))       'offset len
         ' Entry N starts at 4 + N * dataSize; with 16-byte entries, entry 2 starts at byte 36.
         dataSize = Marshal.SizeOf(SysHandleInfo)         'data size to read
 
         'loop thru the number of handles
-        For loopVar = 0 To (entrySize - 1)
+        For loopVar = 0 To (entryCount - 1)
             'calculates the pointer to the new structure of infos to copy
             offset = New IntPtr(pSHandleInfoBuf.ToInt64 + offsetLen + (loopVar * dataSize))
             'copy values inside new structure

@@ -155,7 +155,7 @@ Friend Class clsServiceWatcher
     ''' calling, or only the first snapshot is taken.
     ''' </summary>
     Friend Sub DoMonkeyJob()
-        Dim serviceisnew As Boolean = False
+        Dim servicefound As Boolean = False
 
         'получаем список сервисов на момент запуска монитора
         CurrServices = GetCurrentServices()
@@ -171,14 +171,14 @@ Friend Class clsServiceWatcher
             'проверяем сервисы на их "выход"
             For Each aESS In CurrServices
                 ' Reset here too, so an empty new list leaves no value of the pass before.
-                serviceisnew = False
+                servicefound = False
                 'проверяем не запущены ли они до сих пор, и просто изменили свой статус
                 For Each bESS In NewServices
                     ' Reset for each candidate. A name match sets it and leaves the loop, so
                     ' afterwards it is True only if the service is still listed.
-                    serviceisnew = False
+                    servicefound = False
                     If aESS.lpServiceName = bESS.lpServiceName Then
-                        serviceisnew = True
+                        servicefound = True
                         ' Same name and same state means there is nothing to report.
                         If aESS.dwCurrentState = bESS.dwCurrentState Then
                             Exit For
@@ -194,7 +194,7 @@ Friend Class clsServiceWatcher
                     End If
                 Next
 
-                If Not serviceisnew Then
+                If Not servicefound Then
                     ' Raised for every exit before the Exclude and Enabled filter, so listeners of
                     ' this event see all exits.
                     RaiseEvent ServiceStateChangedESS(aESS, "exited")
@@ -230,17 +230,17 @@ Friend Class clsServiceWatcher
             Next
 
             'проверяем новые сервисы
-            serviceisnew = False
+            servicefound = False
 
             For Each bESS In NewServices
                 For Each aESS In CurrServices
-                    serviceisnew = False
+                    servicefound = False
                     If aESS.lpServiceName = bESS.lpServiceName Then
-                        serviceisnew = True
+                        servicefound = True
                         Exit For
                     End If
                 Next
-                If Not serviceisnew Then
+                If Not servicefound Then
                     ' Raised for every new service before the Exclude and Enabled filter.
                     RaiseEvent ServiceStateChangedESS(bESS, "started")
                     With AppSettings.EvntServiceState
@@ -288,7 +288,7 @@ Friend Class clsServiceWatcher
     ''' call fills a buffer of exactly that size.
     ''' </summary>
     Public Function GetServiceConfig(ByRef servicename As String) As QUERY_SERVICE_CONFIG
-        Dim retVal, BytesNeeded, BufSize As Integer
+        Dim retVal, BytesNeeded As Integer
 
         Dim hSCM, hSC As IntPtr
 

@@ -113,13 +113,13 @@ Friend Class clsShareWatcher
     Friend Sub DoMonkeyJob()
         CurrSessions = CurrentShares()
         While ContinueMonitoring
-            Dim foundCimI As Boolean = False
+            Dim rowFound As Boolean = False
             ' Poll interval. A connection that opens and closes within one interval is never seen.
             Thread.Sleep(300)
             NewSessions = CurrentShares()
             For Each aSI In CurrSessions
                 For Each bSI In NewSessions
-                    foundCimI = False
+                    rowFound = False
                     ' The row key is the share name joined to the client name of the connection,
                     ' for example "Docs" + "\" + "PC1"; neither name can hold a backslash. A
                     ' share-only row has an empty client name, so its key is the share name and
@@ -131,13 +131,13 @@ Friend Class clsShareWatcher
                         Else
                             RaiseEvent ShareEventSI(bSI, "change")
                         End If
-                        foundCimI = True
+                        rowFound = True
                         Exit For
                     End If
                 Next
                 ' No row in the new snapshot has this key, so the connection closed or the share
                 ' was removed.
-                If Not foundCimI Then
+                If Not rowFound Then
                     'fire close event
                     RaiseEvent ShareEventSI(aSI, "close")
                     ' Text, sound and mail are skipped for excluded names, when the event is
@@ -164,16 +164,16 @@ Friend Class clsShareWatcher
                 End If
             Next
             ' Second pass: rows present now but absent from the previous snapshot.
-            foundCimI = False
+            rowFound = False
             For Each bSI In NewSessions
                 For Each aSI In CurrSessions
-                    foundCimI = False
+                    rowFound = False
                     If aSI.si502.netname + "\" + aSI.ci1.coni1_netname = bSI.si502.netname + "\" + bSI.ci1.coni1_netname Then
-                        foundCimI = True
+                        rowFound = True
                         Exit For
                     End If
                 Next
-                If Not foundCimI Then
+                If Not rowFound Then
                     'fire open event
                     RaiseEvent ShareEventSI(bSI, "open")
                     ' The same filters as for close, but using the open-event settings.
@@ -211,7 +211,7 @@ Friend Class clsShareWatcher
         Dim RArray As New ArrayList
         '*******************************
         Dim ptrInfo As IntPtr '-----| Used to de-mem memory coming back from Windows
-        Dim oldptrInfo As IntPtr
+        Dim connPtrInfo As IntPtr
         '*******************************
         Dim ReadInfo As Integer, totEntries As Integer
         Dim ConnRead As Integer, ConnTotal As Integer
@@ -223,17 +223,17 @@ Friend Class clsShareWatcher
         For i = 0 To ReadInfo - 1
             Dim sTmp As New SHARE_INFO_502
             ' The entries lie contiguously in one buffer, so entry i starts at base + i * nsize.
-            Dim oSmtp = New IntPtr(ptrInfo.ToInt64 + (i * nsize))
-            Marshal.PtrToStructure(oSmtp, sTmp)
-            Dim degiso As New ShareInfo
-            degiso.si502 = sTmp
+            Dim entryPtr = New IntPtr(ptrInfo.ToInt64 + (i * nsize))
+            Marshal.PtrToStructure(entryPtr, sTmp)
+            Dim shareRow As New ShareInfo
+            shareRow.si502 = sTmp
             ' The share-only row is added before any connection rows. Close and open messages rely
             ' on its empty connection names.
-            RArray.Add(degiso)
+            RArray.Add(shareRow)
 
-            oldptrInfo = IntPtr.Zero : ConnResume = IntPtr.Zero
+            connPtrInfo = IntPtr.Zero : ConnResume = IntPtr.Zero
             ' Passing the share name as qualifier limits the result to connections to that share.
-            ReturnVal = NetConnectionEnum(Nothing, sTmp.netname, 1, oldptrInfo, MAX_PREFERRED_LENGTH, ConnRead, ConnTotal, ConnResume)
+            ReturnVal = NetConnectionEnum(Nothing, sTmp.netname, 1, connPtrInfo, MAX_PREFERRED_LENGTH, ConnRead, ConnTotal, ConnResume)
             ' A failed lookup lists no connection (ConnRead may still hold the share before's).
             If ReturnVal <> 0 Then ConnRead = 0
             Dim connsize As Integer = Marshal.SizeOf(GetType(_CONNECTION_INFO_1))
@@ -241,27 +241,27 @@ Friend Class clsShareWatcher
             Select Case ConnRead
                 Case 1
                     Dim sTmp2 As New _CONNECTION_INFO_1
-                    oSmtp = New IntPtr(oldptrInfo.ToInt64)
-                    Marshal.PtrToStructure(oSmtp, sTmp2)
-                    Dim degiso2 As New ShareInfo
+                    entryPtr = New IntPtr(connPtrInfo.ToInt64)
+                    Marshal.PtrToStructure(entryPtr, sTmp2)
+                    Dim connectionRow As New ShareInfo
                     ' All connection rows for a share refer to the same SHARE_INFO_502 object.
-                    degiso2.si502 = sTmp
-                    degiso2.ci1 = sTmp2
-                    RArray.Add(degiso2)
+                    connectionRow.si502 = sTmp
+                    connectionRow.ci1 = sTmp2
+                    RArray.Add(connectionRow)
                 Case Else
                     For j = 0 To ConnRead - 1
                         Dim sTmp2 As New _CONNECTION_INFO_1
-                        oSmtp = New IntPtr(oldptrInfo.ToInt64 + (j * connsize))
-                        Marshal.PtrToStructure(oSmtp, sTmp2)
-                        Dim degiso2 As New ShareInfo
-                        degiso2.si502 = sTmp
-                        degiso2.ci1 = sTmp2
-                        RArray.Add(degiso2)
+                        entryPtr = New IntPtr(connPtrInfo.ToInt64 + (j * connsize))
+                        Marshal.PtrToStructure(entryPtr, sTmp2)
+                        Dim connectionRow As New ShareInfo
+                        connectionRow.si502 = sTmp
+                        connectionRow.ci1 = sTmp2
+                        RArray.Add(connectionRow)
                     Next j
             End Select
             ' The strings have already been copied into managed objects, so the native buffer can
             ' be released.
-            ReturnVal = NetApiBufferFree(oldptrInfo)
+            ReturnVal = NetApiBufferFree(connPtrInfo)
         Next i
         ' Released only after every share's connections have been read, because sTmp.netname came
         ' from this buffer's entries.

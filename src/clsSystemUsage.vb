@@ -131,11 +131,11 @@ Public Class clsSystemUsage
         Dim SPI As New SYSTEM_PERFORMANCE_INFORMATION
         Dim SPISize As Integer
         Dim STI As New SYSTEM_TIME_INFORMATION
-        Dim resp, SPI_SIZE As Integer
+        Dim resp, STISize As Integer
         PE = Nothing
         SPISize = Marshal.SizeOf(SPI)
         memstatusLength = Marshal.SizeOf(MS)
-        SPI_SIZE = Marshal.SizeOf(STI)
+        STISize = Marshal.SizeOf(STI)
         ' Each buffer is sized from the managed class, so that class layout must match the native
         ' structure exactly.
         sysinfo = Marshal.AllocHGlobal(SPISize)
@@ -145,9 +145,9 @@ Public Class clsSystemUsage
         Marshal.FreeHGlobal(sysinfo)
         HDDBytes1 = SPI.ReadTransferCount + SPI.WriteTransferCount
         idletime1 = SPI.IdleTime  'Getting the idle time
-        sysinfo = Marshal.AllocHGlobal(SPI_SIZE)
+        sysinfo = Marshal.AllocHGlobal(STISize)
         resp = NtQuerySystemInformation(NTCONST.SystemTimeInformation, _
-                                        sysinfo, SPI_SIZE, _Dummy)
+                                        sysinfo, STISize, _Dummy)
         Marshal.PtrToStructure(sysinfo, STI)
         Marshal.FreeHGlobal(sysinfo)
         ' The baseline is taken before the loop so that the first pass already has a delta.
@@ -160,9 +160,9 @@ Public Class clsSystemUsage
             Marshal.FreeHGlobal(sysinfo)
 
             'getting the kernel time in 100 nanosecond units
-            sysinfo = Marshal.AllocHGlobal(SPI_SIZE)
+            sysinfo = Marshal.AllocHGlobal(STISize)
             resp = NtQuerySystemInformation(NTCONST.SystemTimeInformation, _
-                                            sysinfo, SPI_SIZE, _Dummy)
+                                            sysinfo, STISize, _Dummy)
             Marshal.PtrToStructure(sysinfo, STI)
             Marshal.FreeHGlobal(sysinfo)
 

@@ -84,7 +84,7 @@ Partial Class frmCurrServices
         Dim SelectedItemIndex As Integer = 0
         Dim key As ENUM_SERVICE_STATUS
         Dim items() As ListViewItem
-        Dim serviceHash As ArrayList
+        Dim serviceList As ArrayList
         Dim Item As ListViewItem
         Dim i As Integer = 0
         ' Remembers the row position, not the service, across the refill.
@@ -92,10 +92,10 @@ Partial Class frmCurrServices
         ' Suppresses repainting while every row is cleared and re-added.
         lvCurrent.BeginUpdate()
         lvCurrent.Items.Clear()
-        serviceHash = ServiceWatchMachine.GetCurrentServices
+        serviceList = ServiceWatchMachine.GetCurrentServices
         ' An empty list gives ReDim items(-1), a zero-length array, so AddRange adds nothing.
-        ReDim items(serviceHash.Count - 1)
-        For Each key In serviceHash
+        ReDim items(serviceList.Count - 1)
+        For Each key In serviceList
             Item = MakeNewItem(key)
             items(i) = Item
             i += 1
@@ -112,7 +112,7 @@ Partial Class frmCurrServices
 
     Private Function MakeNewItem(ByVal aESS As ENUM_SERVICE_STATUS) As ListViewItem
         Dim tmpItem As New ListViewItem
-        Dim keyset As clsServiceWatcher.QUERY_SERVICE_CONFIG
+        Dim serviceConfig As clsServiceWatcher.QUERY_SERVICE_CONFIG
         Dim ClearFileName As String
         ' Subitem order is relied on elsewhere: 2 is state, 4 is file name and 5 is the start
         ' account shown under "Started".
@@ -147,11 +147,11 @@ Partial Class frmCurrServices
             Case Else
                 tmpItem.SubItems.Add(aESS.dwServiceType.ToString)
         End Select
-        keyset = New clsServiceWatcher.QUERY_SERVICE_CONFIG
-        keyset = ServiceWatchMachine.GetServiceConfig(aESS.lpServiceName)
+        serviceConfig = New clsServiceWatcher.QUERY_SERVICE_CONFIG
+        serviceConfig = ServiceWatchMachine.GetServiceConfig(aESS.lpServiceName)
         ' Strips the "\??\" object prefix and quotes so the path can be shown and used as a file
         ' name.
-        ClearFileName = keyset.lpBinaryPathName.Replace("\??\", "") _
+        ClearFileName = serviceConfig.lpBinaryPathName.Replace("\??\", "") _
             .Replace("""", "")
         ' StartsWith is case-sensitive, hence both spellings. Replace changes every occurrence,
         ' not only the prefix.
@@ -170,7 +170,7 @@ Partial Class frmCurrServices
         Environment.SystemDirectory)
 
         tmpItem.SubItems.Add(ClearFileName)
-        tmpItem.SubItems.Add(keyset.lpServiceStartName)
+        tmpItem.SubItems.Add(serviceConfig.lpServiceStartName)
         Return tmpItem
     End Function
 

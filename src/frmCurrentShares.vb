@@ -13,8 +13,8 @@ Friend Class frmCurrentShares
     End Sub
 
 #Region "API declarations"
-    Private Declare Unicode Function NetShareDel Lib "netapi32.dll" (ByVal lptstr As String, ByVal p1 As String, _
-        ByVal dword As Integer) As Integer
+    Private Declare Unicode Function NetShareDel Lib "netapi32.dll" (ByVal servername As String, ByVal netname As String, _
+        ByVal reserved As Integer) As Integer
     Private Declare Auto Function NetSessionDel Lib "netapi32.dll" (ByVal serverName As String, _
             ByVal UncClientName As String, ByVal username As String) As Integer
     Const ERROR_ACCESS_DENIED As Integer = 5

@@ -122,14 +122,14 @@ Public Class frmServiceInfo
         ' Each section has its own Try, so a failure in one still leaves the others on the page
         ' with the error text inline.
         Try
-            Dim depszc As ServiceProcess.ServiceController() = msvc.DependentServices
+            Dim dependents As ServiceProcess.ServiceController() = msvc.DependentServices
             adata += "<b>Services that are dependent on " & HtmlText(_aESS.lpServiceName) & ":</b><br>"
-            For Each dep As ServiceProcess.ServiceController In depszc
+            For Each dep As ServiceProcess.ServiceController In dependents
                 adata += " - " & HtmlText(dep.ServiceName) & ": " & HtmlText(dep.DisplayName) & "<br>"
             Next
             adata += "<b>Service " & HtmlText(_aESS.lpServiceName) & " depends on :</b><br>"
-            depszc = msvc.ServicesDependedOn
-            For Each dep As ServiceProcess.ServiceController In depszc
+            dependents = msvc.ServicesDependedOn
+            For Each dep As ServiceProcess.ServiceController In dependents
                 adata += " - " & HtmlText(dep.ServiceName) & ": " & HtmlText(dep.DisplayName) & "<br>"
             Next
         Catch exp As Exception

@@ -8,7 +8,7 @@ Public Class frmSettings
     ''' <summary>
     ''' Copies of the eight event kinds, in the order of cboEvent's items.
     ''' </summary>
-    Private Events() As EventSettings
+    Private EventCopies() As EventSettings
     Private ShownEvent As Integer = -1
     Private PrevDateTimeFormat As String = AppSettings.DateTimeFormat
 
@@ -19,7 +19,7 @@ Public Class frmSettings
         InitializeComponent()
 
         fInformer = informer
-        Events = New EventSettings() {EvntProcessStart.Clone, EvntProcessExit.Clone, EvntServiceState.Clone, _
+        EventCopies = New EventSettings() {EvntProcessStart.Clone, EvntProcessExit.Clone, EvntServiceState.Clone, _
             EvntShareOpen.Clone, EvntShareClose.Clone, EvntNetworkOpen.Clone, EvntNetworkClose.Clone, EvntLowMemory.Clone}
         cboEvent.Items.AddRange(New String() {"Process started", "Process exited", "Service state changed", "Share opened", _
             "Share closed", "Network connection opened", "Network connection closed", "Low memory"})
@@ -44,7 +44,7 @@ Public Class frmSettings
     Private Sub cboEvent_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboEvent.SelectedIndexChanged
         KeepEvent()
         ShownEvent = cboEvent.SelectedIndex
-        With Events(ShownEvent)
+        With EventCopies(ShownEvent)
             chkEnabled.Checked = .Enabled
             txtExclude.Text = .Exclude
             chkSound.Checked = .SoundEnabled
@@ -62,7 +62,7 @@ Public Class frmSettings
     ''' </summary>
     Private Sub KeepEvent()
         If ShownEvent < 0 Then Exit Sub
-        With Events(ShownEvent)
+        With EventCopies(ShownEvent)
             .Enabled = chkEnabled.Checked
             .Exclude = txtExclude.Text
             .SoundEnabled = chkSound.Checked
@@ -105,9 +105,9 @@ Public Class frmSettings
 
     Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
         KeepEvent()
-        EvntProcessStart = Events(0) : EvntProcessExit = Events(1) : EvntServiceState = Events(2)
-        EvntShareOpen = Events(3) : EvntShareClose = Events(4) : EvntNetworkOpen = Events(5)
-        EvntNetworkClose = Events(6) : EvntLowMemory = Events(7)
+        EvntProcessStart = EventCopies(0) : EvntProcessExit = EventCopies(1) : EvntServiceState = EventCopies(2)
+        EvntShareOpen = EventCopies(3) : EvntShareClose = EventCopies(4) : EvntNetworkOpen = EventCopies(5)
+        EvntNetworkClose = EventCopies(6) : EvntLowMemory = EventCopies(7)
         AppSettings.EvntMemoryLimit = CInt(nudMemoryLimit.Value)
 
         AppSettings.FilesPath = If(rbMyDocuments.Checked, FilesPathSettings.MyDocuments, FilesPathSettings.AppFolder)
