@@ -390,9 +390,9 @@ Public Class frmProcesses
 
         Select Case action
             Case ProcAction.procExited
-                ' Flag &H2 is LVFI_STRING, an exact match on the item text, which holds the PID. A
+                ' LVFI_STRING is an exact match on the item text, which holds the PID. A
                 ' wParam of -1 searches from the first item.
-                tLVFINDINFO.flags = &H2
+                tLVFINDINFO.flags = LVFI_STRING
                 tLVFINDINFO.psz = p.PID.ToString
                 tLVFINDINFO.lParam = 0
                 tLVFINDINFO.pt.X = 0
@@ -440,7 +440,7 @@ Public Class frmProcesses
                 End Try
                 StatusBar1.Panels(0).Text = "Total - " & CStr(lvProc.Items.Count)
             Case ProcAction.procChanged
-                tLVFINDINFO.flags = &H2
+                tLVFINDINFO.flags = LVFI_STRING
                 tLVFINDINFO.psz = p.PID.ToString
                 tLVFINDINFO.lParam = 0
                 tLVFINDINFO.pt.X = 0

@@ -83,7 +83,7 @@ Public Class frmServiceInfo
             ' Types up to 8 are the driver kinds (kernel 1, file system 2, adapter 4, recognizer
             ' 8), which GetDevices lists. Own-process and shared-process services (16, 32) are
             ' only listed by GetServices.
-            If _aESS.dwServiceType <= 8 Then
+            If _aESS.dwServiceType <= clsServiceWatcher.SERVICE_RECOGNIZER_DRIVER Then
                 svcList = ServiceProcess.ServiceController.GetDevices()
             Else
                 svcList = ServiceProcess.ServiceController.GetServices()

@@ -109,9 +109,9 @@ Public Class frmSystem
             '****** create folder .. if not exists
             Dim FilesLocation As String = ""
             Select Case AppSettings.FilesPath
-                Case 0
+                Case FilesPathSettings.AppFolder
                     FilesLocation = Application.StartupPath & "\" & Application.ProductName & " Snapshots\"
-                Case 1
+                Case FilesPathSettings.MyDocuments
                     FilesLocation = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\" & Application.ProductName & " Snapshots\"
             End Select
 
@@ -162,7 +162,7 @@ Public Class frmSystem
             FileClose(1)
 
             If AppSettings.ShowSnapshot Then
-                ShellExecute(Me.Handle, "open", strFileName, "", "", 10)
+                ShellExecute(Me.Handle, "open", strFileName, "", "", ApiWindowState.SW_SHOWDEFAULT)
             Else
                 MsgBox("Saved to " & strFileName, MsgBoxStyle.Information)
             End If
