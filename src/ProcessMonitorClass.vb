@@ -70,7 +70,7 @@ Friend Class ProcessMonitorClass
                 ' The sum is divided by 10,000,000 and formatted to at most two decimals; for
                 ' example, 25,000,000 gives "2.5". ProcessorTime is a string, so changes are
                 ' detected by comparing text.
-                pi.ProcessorTime = CStr(((st + dt) / 10000000.0).ToString("0.##"))
+                pi.ProcessorTime = ((st + dt) / 10000000.0).ToString("0.##")
             Else
                 pi.ProcessorTime = "-"
             End If
@@ -204,7 +204,7 @@ Friend Class ProcessMonitorClass
         If pHnd.ToInt32 <> 0 Then
             ModTHelper.GetProcessTimes(pHnd, kt, ut, st, dt)
             ModTHelper.CloseHandle(pHnd)
-            Return CType(((st + dt) / 10000000.0), Double)
+            Return (st + dt) / 10000000.0
         Else
             Return 0
         End If

@@ -478,11 +478,7 @@ Class clsTCPWatcher__
     '//=============== 
     Private Function GetTcpPortNumber(ByVal DWord As Integer) As Integer
 
-        Dim g_port As Integer
-
-        g_port = DWord \ 256 + (DWord Mod 256) * 256
-
-        Return g_port
+        Return DWord \ 256 + (DWord Mod 256) * 256
 
     End Function
 

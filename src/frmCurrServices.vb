@@ -147,7 +147,6 @@ Partial Class frmCurrServices
             Case Else
                 tmpItem.SubItems.Add(aESS.dwServiceType.ToString)
         End Select
-        serviceConfig = New clsServiceWatcher.QUERY_SERVICE_CONFIG
         serviceConfig = ServiceWatchMachine.GetServiceConfig(aESS.lpServiceName)
         ' Strips the "\??\" object prefix and quotes so the path can be shown and used as a file
         ' name.

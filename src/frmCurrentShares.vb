@@ -143,12 +143,12 @@ Friend Class frmCurrentShares
     Private Sub btnDelShare_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelShare.Click
         Dim res As Integer
         If MsgBox("Do you want to stop sharing of <" & lvCurrent.SelectedItems(0).SubItems(1).Text & ">?", _
-            CType((MsgBoxStyle.Question + MsgBoxStyle.YesNo), MsgBoxStyle)) = MsgBoxResult.Yes Then
+            MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             If lvCurrent.SelectedItems(0).SubItems(2).Text = "IPC" _
                 OrElse lvCurrent.SelectedItems(0).SubItems(2).Text = "SPECIAL" Then
                 If MsgBox("This is the specail system share! " & vbCrLf & _
                     "Do you really want to stop sharing of <" & lvCurrent.SelectedItems(0).SubItems(1).Text & _
-                    ">?", CType((MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical), MsgBoxStyle)) _
+                    ">?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical) _
                     = MsgBoxResult.Yes Then
                     res = NetShareDel("", lvCurrent.SelectedItems(0).SubItems(1).Text, 0)
                 End If
@@ -159,7 +159,7 @@ Friend Class frmCurrentShares
         ' res stays 0 when the user answers No, so only a nonzero result from the call shows a
         ' message.
         If res Then
-            MsgBox(res & vbTab & New System.ComponentModel.Win32Exception(res).Message, CType((MsgBoxStyle.Critical), MsgBoxStyle))
+            MsgBox(res & vbTab & New System.ComponentModel.Win32Exception(res).Message, MsgBoxStyle.Critical)
         End If
     End Sub
 
@@ -177,12 +177,12 @@ Friend Class frmCurrentShares
         Dim res As Integer
         If MsgBox("Do you want to close connection with computer <" & lvCurrent.SelectedItems(0).SubItems(4).Text _
             & "> , user <" & lvCurrent.SelectedItems(0).SubItems(3).Text & ">?", _
-            CType((MsgBoxStyle.Question + MsgBoxStyle.YesNo), MsgBoxStyle)) _
+            MsgBoxStyle.Question + MsgBoxStyle.YesNo) _
             = MsgBoxResult.Yes Then
             res = NetSessionDel("", "\\" & lvCurrent.SelectedItems(0).SubItems(4).Text, lvCurrent.SelectedItems(0).SubItems(3).Text)
         End If
         If res Then
-            MsgBox(res & vbTab & New System.ComponentModel.Win32Exception(res).Message, CType((MsgBoxStyle.Critical), MsgBoxStyle))
+            MsgBox(res & vbTab & New System.ComponentModel.Win32Exception(res).Message, MsgBoxStyle.Critical)
         End If
     End Sub
 End Class

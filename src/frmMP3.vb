@@ -452,7 +452,6 @@ Public Class frmMP3
      End Try
      objLVitem = lvPlayList.Items.Add(aFile.Substring(aFile.LastIndexOf("\") + 1))
      objLVitem.Tag = aFile
-     id3tags = GetMP3Tags(aFile)
      objLVitem.SubItems.Add(id3tags.id3Title)
      objLVitem.SubItems.Add(id3tags.id3Artist)
      objLVitem.SubItems.Add(id3tags.id3Album)
@@ -516,8 +515,7 @@ Public Class frmMP3
   ' Writes the same 16-bit value into both halves of the volume word. Example: 32768 gives "8000"
   ' & "8000", which is &H80008000. The slider maximum of 65535 keeps each half to 4 hex digits.
   uVolume = CType("&H" & Hex(aVolume).PadLeft(4, "0") & Hex(aVolume).PadLeft(4, "0"), UInt32)
-  Dim hdl As New System.IntPtr(0)
-  waveOutSetVolume(hdl, uVolume)
+  waveOutSetVolume(IntPtr.Zero, uVolume)
 
  End Sub
 

@@ -37,7 +37,7 @@ Public Class frmProcessInfo
                 For i = 0 To _processes.Length - 1
                     ' proc is kept on the form because btnInfo_Click reads the same process later.
                     proc = _processes(i)
-                    If CType(proc, Process).Id = _processID Then
+                    If proc.Id = _processID Then
                         Exit For
                     End If
                 Next
@@ -123,7 +123,6 @@ Public Class frmProcessInfo
         strFileName = strFileName.Replace(".", "")
         strFileName = strFileName.Replace("-", "")
         strFileName = strFileName.Replace(" ", "-")
-        strFileName = strFileName & ""
 
         ' Ïàïêà
         If Dir(snapFolderName, FileAttribute.Directory) = "" Then MkDir(snapFolderName)
@@ -248,19 +247,15 @@ Public Class frmProcessInfo
         Print(1, "<ul>")
         Try
 
-            ' The inner Catch rethrows, so the first failing module ends the list and the outer
-            ' handler writes the error; the closing tags below are still written.
+            ' The first failing module ends the list and the handler below writes the error; the
+            ' closing tags below are still written.
             For Each objModule As System.Diagnostics.ProcessModule In proc.Modules
-                Try
-                    With objModule
-                        Print(1, "<li><b>Module name: </b>" & HtmlText(.ModuleName) & " (" & _
-                            HtmlText(.FileName) & "); <b> memory size: </b>" & Format(.ModuleMemorySize, "#,#0") & " <br>")
-                        ' Each module is disposed once its line has been written.
-                        .Dispose()
-                    End With
-                Catch
-                    Throw
-                End Try
+                With objModule
+                    Print(1, "<li><b>Module name: </b>" & HtmlText(.ModuleName) & " (" & _
+                        HtmlText(.FileName) & "); <b> memory size: </b>" & Format(.ModuleMemorySize, "#,#0") & " <br>")
+                    ' Each module is disposed once its line has been written.
+                    .Dispose()
+                End With
             Next
 
         Catch ex As Exception
@@ -308,7 +303,7 @@ Public Class frmProcessInfo
 
     Private Sub frmProcessInfo_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
         ' The form is shown at 70% opacity while resizing and restored when resizing ends.
-        Me.Opacity = 70 / 100
+        Me.Opacity = 0.7
     End Sub
 
     Private Sub frmProcessInfo_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd

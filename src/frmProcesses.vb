@@ -215,10 +215,7 @@ Public Class frmProcesses
                 Case ProcessPriorityClass.Normal : mnuNormal.Checked = True
                 Case ProcessPriorityClass.RealTime : mnuReal.Checked = True
             End Select
-            Dim DownPoint As New Point
-            DownPoint.X = e.X
-            DownPoint.Y = e.Y
-            ContextMenu1.Show(btnPriority, DownPoint)
+            ContextMenu1.Show(btnPriority, e.Location)
         Catch
         End Try
     End Sub
@@ -405,12 +402,11 @@ Public Class frmProcesses
                 End If
                 StatusBar1.Panels(0).Text = "Total - " & CStr(lvProc.Items.Count)
             Case ProcAction.procStarted
-                Dim itm As New ListViewItem
-                itm = lvProc.Items.Add(p.PID.ToString)
+                Dim itm As ListViewItem = lvProc.Items.Add(p.PID.ToString)
                 itm.Tag = p.PID.ToString
                 itm.SubItems.Add(p.ProcessName)
                 itm.SubItems.Add(p.ProcessPriority.ToString)
-                itm.SubItems.Add(p.ProcessorTime.ToString)
+                itm.SubItems.Add(p.ProcessorTime)
                 itm.SubItems.Add(p.ThreadsCount.ToString)
                 itm.SubItems.Add(p.HandlesCount.ToString)
                 ' MemoryUsage is already in KB, as in BuildList and procChanged.

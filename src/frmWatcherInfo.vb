@@ -44,7 +44,7 @@ Partial Public Class frmWatcherInfo
             ' Spreads the fade over the configured seconds: each tick takes 1% opacity, so
             ' reaching zero takes InitialOpacity ticks. For example, 10 s at 80% gives 10000 \ 80
             ' = 125 ms per tick, and 80 ticks take 10 s.
-            Timer1.Interval = AppSettings.EvntWindowDisappear * 1000 \ (100 - (100 - AppSettings.EvntWindowInitialOpacity))
+            Timer1.Interval = AppSettings.EvntWindowDisappear * 1000 \ AppSettings.EvntWindowInitialOpacity
             Timer1.Enabled = True
         End If
     End Sub
