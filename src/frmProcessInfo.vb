@@ -5,7 +5,7 @@
 Public Class frmProcessInfo
     Inherits System.Windows.Forms.Form
 
-    ' Ïàðàìåòð
+    ' Параметр
     Public Property ProcessID() As Integer
         Get
             Return _processID
@@ -31,7 +31,7 @@ Public Class frmProcessInfo
             ' placeholders put first, not the values of the process before.
             Me.ProcessID = -999
             Try
-                ' Ïîïûáàòüñÿ íàéòè ïðîöåññ
+                ' Попыбаться найти процесс
                 Dim _processes() As System.Diagnostics.Process = Process.GetProcesses
                 Dim i As Integer
                 For i = 0 To _processes.Length - 1
@@ -44,7 +44,7 @@ Public Class frmProcessInfo
                 ' No process has this id any more.
                 If i = _processes.Length Then proc = Nothing
 
-                ' þçåð è õàíäëû
+                ' юзер и хандлы
                 Dim icoHandle As IntPtr = Nothing
                 Me.Text = "About " & proc.ProcessName
                 txtCreated.Text = proc.StartTime.ToString()
@@ -53,7 +53,7 @@ Public Class frmProcessInfo
                 ' ExtractIcon.
                 txtExePath.Text = proc.MainModule.FileName.Replace("\??\", "")
 
-                ' èíôî î ïðîöåññå
+                ' инфо о процессе
                 fvi = System.Diagnostics.FileVersionInfo.GetVersionInfo(proc.MainModule.FileName.Replace("\??\", ""))
                 With fvi
                     txtVendor.Text = .CompanyName
@@ -111,10 +111,10 @@ Public Class frmProcessInfo
                 snapFolderName = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & "\" & System.Windows.Forms.Application.ProductName & " Snapshots\"
         End Select
 
-        ' Cursor à êîìïü
+        ' Cursor а компь
         Me.Cursor = Cursors.WaitCursor
 
-        ' Âûâåñòè äàòó äðóæíî
+        ' Вывести дату дружно
         Dim strFileName As String = DateTime.Now.ToString()
         ' Strips the separators so the name holds only digits and hyphens for common formats, e.g.
         ' time "14:07:09" becomes "140709" and the space before it becomes "-".
@@ -124,7 +124,7 @@ Public Class frmProcessInfo
         strFileName = strFileName.Replace("-", "")
         strFileName = strFileName.Replace(" ", "-")
 
-        ' Ïàïêà
+        ' Папка
         If Dir(snapFolderName, FileAttribute.Directory) = "" Then MkDir(snapFolderName)
 
         ' Two snapshots of the same process within one second get the same name, and
