@@ -12,6 +12,8 @@ Public Class frmServiceInfo
     Private msvc As ServiceProcess.ServiceController
     Private controllers As New SortedList(Of String, ServiceProcess.ServiceController)
     Private services As ServiceProcess.ServiceController()
+    ' Set when DisplayServiceInfo is called while the worker is busy with an earlier service.
+    Private _askedAgain As Boolean
 
 #Region "Win32 calls"
     ''' <summary>
@@ -55,14 +57,14 @@ Public Class frmServiceInfo
     End Property
 
     ''' <summary>
-    ''' A run still busy with an earlier service is cancelled, and it starts this one when it
-    ''' completes.
+    ''' A run still busy with an earlier service is marked as asked again: it is cancelled, or not
+    ''' shown if it has already finished, and it starts this one when it completes.
     ''' </summary>
     Friend Sub DisplayServiceInfo()
         If Me.BackgroundWorker1.IsBusy Then
-            BackgroundWorker1.CancelAsync()
+            _askedAgain = True
         Else
-            BackgroundWorker1.RunWorkerAsync()
+            BackgroundWorker1.RunWorkerAsync(Threading.SynchronizationContext.Current)
         End If
     End Sub
 
@@ -170,14 +172,18 @@ Public Class frmServiceInfo
         End If
         adata += "</body></html>"
         ' The page is shown on the form's thread, when the work completes, unless a later call has
-        ' cancelled it.
-        e.Cancel = BackgroundWorker1.CancellationPending
+        ' cancelled it. The flag is read on the form's thread, where DisplayServiceInfo sets it, through
+        ' the context that RunWorkerAsync was given (it outlives the form if the form is closed).
+        CType(e.Argument, Threading.SynchronizationContext).Send(Sub() e.Cancel = _askedAgain, Nothing)
         e.Result = adata
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        If e.Cancelled Then
-            BackgroundWorker1.RunWorkerAsync()
+        ' A call that came after the flag was read still found the worker busy, so the flag and
+        ' not e.Cancelled decides.
+        If _askedAgain Then
+            _askedAgain = False
+            BackgroundWorker1.RunWorkerAsync(Threading.SynchronizationContext.Current)
         Else
             WebBrowser1.DocumentText = CStr(e.Result)
         End If
